@@ -310,6 +310,17 @@ Partial Public Class frmMain
     ''' <summary>
     ''' A one-shot request. ControlManager consumes it and sets it back to CTRL_NONE.
     ''' </summary>
+    Public Enum ProgramModeNum As Integer
+        MODE_CV = frmMain.MODE_CV
+        MODE_CC = frmMain.MODE_CC
+    End Enum
+
+    Public Enum WorkingModeNum As Integer
+        MODE_OFF = PRG_OFF
+        MODE_STEP = PRG_STEP
+        MODE_SWEEP = PRG_SWEEP
+    End Enum
+
     Public Enum ProgramCtrlNum As Integer
         CTRL_NONE
         CTRL_START
@@ -916,8 +927,6 @@ Partial Public Class frmMain
         SerialPort.StopBits = IO.Ports.StopBits.One
         SerialPort.Handshake = IO.Ports.Handshake.None
         SerialPort.RtsEnable = Enabled
-        ' A threshold of 1 raises DataReceived as soon as any byte arrives.
-        SerialPort.ReceivedBytesThreshold = 1
         SerialPort.ReadBufferSize = 1024
 
         Try
