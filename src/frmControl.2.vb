@@ -14,7 +14,7 @@ Partial Public Class frmControl
 
 #Region " Load時初期化 "
 
-    Private Sub frmControl_Load(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub frmControl_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         Dim myOS As System.OperatingSystem = System.Environment.OSVersion
 
@@ -56,6 +56,7 @@ Partial Public Class frmControl
         Next i
 
         cmbAddr.SelectedIndex = 0
+        intDevAddr = cmbAddr.SelectedIndex + 1
 
         '-- MODE ComboBox
         cmbPrgMode.Items.Clear()
@@ -66,6 +67,29 @@ Partial Public Class frmControl
 
         'Interpolation Data Gridview STYLE
         Call SetDataGridViewStyle()
+        number = New System.Text.RegularExpressions.Regex("^([0-9]+\.?[0-9]*|\.[0-9]+)$")
+        ReDim prCtrl(frmMain.PRG_ROW_MAX)
+        ReDim arrayDGVolt(99)
+        ReDim arrayDGAmp(99)
+        ReDim arrayDGTime(99)
+        ReDim arrayDGMode(99)
+        '制御時間 最小0.01秒～最大PRG_TIME_MAX秒
+        dbl_TIME_MIN = 0.01
+        dbl_TIME_MAX = frmMain.PRG_TIME_MAX
+        dbl_TIME_FORMAT = "0.00"
+
+        'OVP・OCPマーカーの基準位置（値0のときの位置。デザイナーの配置）
+        intOvpPointX = 169
+        intOvpPointY = 91
+        intOvpPointTextX = 163
+        intOvpPointTextY = 100
+        intOcpPointX = 169
+        intOcpPointY = 91
+        intOcpPointTextX = 163
+        intOcpPointTextY = 100
+
+        blnGlobalOutp = My.Settings.chkGrobalOutp
+        CheckBox1.Checked = blnGlobalOutp
 
         udVolt.BackColor = System.Drawing.SystemColors.Window
         udCurr.BackColor = System.Drawing.SystemColors.Window

@@ -230,8 +230,8 @@ Partial Public Class frmControl
                     ' Reread the setpoints, protection levels and output state after a sequence
                     ' stops, since the sequence may have changed them. The groupBox3 check limits
                     ' this to one round of queries.
-                    frmMain.EnqueSend("VOLT", frmMain.SendStateNum.REQ_VOLT)
-                    frmMain.EnqueSend("CURR", frmMain.SendStateNum.REQ_CURR)
+                    frmMain.EnqueSend("VOLT?", frmMain.SendStateNum.REQ_VOLT)
+                    frmMain.EnqueSend("CURR?", frmMain.SendStateNum.REQ_CURR)
                     frmMain.EnqueSend("VOLT:PROT?", frmMain.SendStateNum.REQ_OVP)
                     frmMain.EnqueSend("CURR:PROT?", frmMain.SendStateNum.REQ_OCP)
                     frmMain.EnqueSend("OUTP?", frmMain.SendStateNum.REQ_SEQ_RESET)

@@ -48,8 +48,7 @@ Partial Public Class frmControl
     Public seCtrl As frmMain.StopEvent                  '停止事件属性
     Public pmCtrl As frmMain.ProgramManage              '程序管理属性
     ''' <summary>
-    ''' This stays Nothing until an array is assigned. Reading its length or an element before then
-    ''' throws a NullReferenceException.
+    ''' PRG_ROW_MAX + 1 rows, made when the form loads.
     ''' </summary>
     Public prCtrl As frmMain.ProgramRow()               '编程输出模式表格属性
     Public dblVolt As Double                            '电压
@@ -84,8 +83,7 @@ Partial Public Class frmControl
     Public intCol As Integer
     Public intRow As Integer
     ''' <summary>
-    ''' This is Nothing until a Regex is assigned to it. Calling a match method on it before then
-    ''' throws.
+    ''' A plain decimal number, set when the form loads.
     ''' </summary>
     Public number As Regex
     '表格

@@ -1034,6 +1034,94 @@ Partial Public Class frmMain
     End Sub
 
     ''' <summary>
+    ''' 受信データ解析処理
+    ''' </summary>
+    ''' <param name="str"></param>
+    ''' <remarks>UIスレッドで、DataSendが最後に送信した指令の状態(ssnStat)に従って応答を読む</remarks>
+    Private Sub DataAnalyze(ByVal str As String)
+        Dim dblValue As Double
+        Dim lngValue As Long
+        Dim strData() As String
+
+        Select Case ssnStat
+            Case SendStateNum.WAIT_ACK_ADDR
+                Select Case cpConfig.intInterface
+                    Case IF_RS232C
+                        ToolStripStatusLabel1.Text = cpConfig.strComName
+                    Case IF_TCPIP
+                        ToolStripStatusLabel1.Text = cpConfig.strHostIp & ":" & cpConfig.intHostPort.ToString
+                End Select
+                respDevice.Set()
+            Case SendStateNum.ACK_OFF
+                blnAckOff = True
+            Case SendStateNum.REQ_IDN
+                pspPS(intDevAddr).strName = str
+            Case SendStateNum.REQ_PARA
+                strData = str.Split(","c)
+                If Long.TryParse(strData(strData.Length - 1), lngValue) Then pspPS(intDevAddr).intPara = CInt(lngValue)
+                GetTypeParam(pspPS(intDevAddr))
+            Case SendStateNum.REQ_VOLT
+                If Double.TryParse(str, dblValue) Then pspPS(intDevAddr).dblVolt = dblValue
+            Case SendStateNum.REQ_CURR
+                If Double.TryParse(str, dblValue) Then pspPS(intDevAddr).dblCurr = dblValue
+            Case SendStateNum.REQ_OVP
+                If Double.TryParse(str, dblValue) Then pspPS(intDevAddr).dblOvp = dblValue
+            Case SendStateNum.REQ_OCP
+                If Double.TryParse(str, dblValue) Then pspPS(intDevAddr).dblOcp = dblValue
+            Case SendStateNum.REQ_DELTA_R
+                If Double.TryParse(str, dblValue) Then
+                    pspPS(intDevAddr).dblDeltaR = dblValue
+                    pspPS(intDevAddr).blnDeltaR_Ena = True
+                End If
+            Case SendStateNum.REQ_OUT
+                If Long.TryParse(str, lngValue) Then pspPS(intDevAddr).intOutput = CInt(lngValue)
+            Case SendStateNum.REQ_MODE
+                If Long.TryParse(str, lngValue) Then
+                    pspPS(intDevAddr).intOutMode = CInt(lngValue)
+                    pspPS(intDevAddr).blnSlew_Ena = True
+                End If
+            Case SendStateNum.REQ_SEQ_MODE
+                ' 初期処理の最後の応答。コントロール画面に装置の設定値とリミットを渡し、計測を開始する
+                If Long.TryParse(str, lngValue) Then blnSeqMode = (lngValue <> 0)
+                frmControl.frmControlInitialize(pspPS(intDevAddr))
+                tmMagange.lngMeas = TIM_MEAS
+            Case SendStateNum.REQ_MEAS_VOLT
+                If Double.TryParse(str, dblValue) Then pspPS(intDevAddr).dblMeasVolt = dblValue
+                MonitorRenewal()
+            Case SendStateNum.REQ_MEAS_CURR
+                If Double.TryParse(str, dblValue) Then pspPS(intDevAddr).dblMeasCurr = dblValue
+                MonitorRenewal()
+            Case SendStateNum.REQ_MEAS_POW
+                If Double.TryParse(str, dblValue) Then pspPS(intDevAddr).dblMeasPow = dblValue
+                MonitorRenewal()
+            Case SendStateNum.REQ_MEAS_STAT
+                If Long.TryParse(str, lngValue) Then
+                    pspPS(intDevAddr).lngStatus = lngValue
+                    ' 計測ファイルの装置ステータス欄（STAT_CV_STS～の16進値加算）
+                    sbPsStatus.Clear()
+                    sbPsStatus.Append(lngValue.ToString("X5"))
+                End If
+                MonitorRenewal()
+            Case SendStateNum.REQ_SEQ_STAT
+                If Long.TryParse(str, lngValue) Then blnSeqRun = (lngValue <> 0)
+            Case SendStateNum.REQ_SEQ_RESET
+                If Long.TryParse(str, lngValue) Then pspPS(intDevAddr).intOutput = CInt(lngValue)
+                frmControl.pspCtrl.dblOvp = pspPS(intDevAddr).dblOvp
+                frmControl.pspCtrl.dblOcp = pspPS(intDevAddr).dblOcp
+                frmControl.ResetCVCC()
+            Case SendStateNum.REQ_FREE
+                Dim fcd As FreeCmdDelegate = AddressOf frmFreeCmd.ReceiveData
+                Me.BeginInvoke(fcd, New Object() {str})
+            Case SendStateNum.FW_VER To SendStateNum.ALM_CONT_PL
+                If frmFunction.Visible Then frmFunction.FunctionData(ssnStat, str)
+        End Select
+
+        ' DataSendの応答待ちを終了する
+        tmMagange.lngTmo = 0
+        receiveDone.Set()
+    End Sub
+
+    ''' <summary>
     ''' TCPIP送信完了コールバック処理
     ''' </summary>
     ''' <param name="ar"></param>
@@ -2623,8 +2711,8 @@ EXITPOINT:
         swMainTimer.Reset()
         swMainTimer.Start()
 
-        ' Polling pauses while lngMeas is 0 or the app is in APP_INIT. This handler only reloads
-        ' the counter after a query and never starts it from 0.
+        ' Polling pauses while lngMeas is 0 or the app is in APP_INIT. DataAnalyze starts it when the
+        ' last answer of InitialSequence arrives, and this handler reloads it after each query.
         If 0 < tmMagange.lngMeas And intAppStat <> AppStateNum.APP_INIT Then
             tmMagange.lngMeas = tmMagange.lngMeas - 1
             If tmMagange.lngMeas <= 0 Then

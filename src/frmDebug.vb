@@ -1,0 +1,5 @@
+Public Class frmDebug
+
+    Public Sub RenewalTextBox()
+    End Sub
+End Class

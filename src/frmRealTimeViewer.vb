@@ -1,0 +1,3 @@
+Public Class frmRealTimeViewer
+
+End Class
