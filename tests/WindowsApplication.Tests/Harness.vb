@@ -1,0 +1,94 @@
+' 試験の土台: 1 試験ごとに新しい STA スレッドでプログラムの既定フォームを使い、電源の代役と TCP でつなぐ。
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
+Friend Class Harness
+    Public Unit As PowerSupply.Unit
+    ''' <summary>表示されたメッセージボックスの本文（順番通り）</summary>
+    Public Boxes As New List(Of String)
+    ''' <summary>メッセージボックスへの答え</summary>
+    Public Answer As DialogResult = DialogResult.Yes
+
+    ''' <summary>新しい UI スレッドで body を実行する。body の例外は呼び出し元に返す。</summary>
+    Public Shared Sub Run(ByVal body As Action(Of Harness), Optional ByVal unit As PowerSupply.Unit = Nothing)
+        Dim err As Exception = Nothing
+        Dim th As New Thread(Sub()
+                                 Dim h As New Harness
+                                 h.Unit = If(unit, New PowerSupply.Unit(0))
+                                 h.Unit.Start()
+                                 Dim tmBox As New System.Windows.Forms.Timer With {.Interval = 50}
+                                 AddHandler tmBox.Tick, AddressOf h.AnswerBoxes
+                                 tmBox.Start()
+                                 Try
+                                     body(h)
+                                 Catch ex As Exception
+                                     err = ex
+                                 Finally
+                                     h.Answer = DialogResult.OK
+                                     Global.WindowsApplication.My.MyProject.Forms.frmMain.Close()
+                                     tmBox.Stop()
+                                     h.Unit.Stop()
+                                 End Try
+                             End Sub)
+        th.SetApartmentState(ApartmentState.STA)
+        th.Start()
+        th.Join()
+        If err IsNot Nothing Then Throw New Exception(err.Message, err)
+    End Sub
+
+    ''' <summary>ライセンス確認の後ろから、代役の電源へつないで起動する（接続完了まで待つ）。</summary>
+    Public Function Start(Optional ByVal wait As Boolean = True) As frmMain
+        Global.WindowsApplication.My.MySettings.Default.UseIF = frmMain.IF_TCPIP
+        Global.WindowsApplication.My.MySettings.Default.HostIp = "127.0.0.1"
+        Global.WindowsApplication.My.MySettings.Default.HostPort = Unit.Port
+        Dim main As frmMain = Global.WindowsApplication.My.MyProject.Forms.frmMain
+        main.Show()
+        main.InitializeSequence()
+        If wait Then WaitFor(Function() Ps().dblMeasVolt = Unit.MeasVolt AndAlso Ctl(Of NumericUpDown)(Forms.frmControl, "udVolt").Maximum < 9999)
+        Return main
+    End Function
+
+    Public ReadOnly Property Forms As Global.WindowsApplication.My.MyProject.MyForms
+        Get
+            Return Global.WindowsApplication.My.MyProject.Forms
+        End Get
+    End Property
+
+    Public Function Ps() As frmMain.PowerSupplyProperty
+        Dim psp As New frmMain.PowerSupplyProperty
+        Forms.frmMain.GetPsParam(psp)
+        Return psp
+    End Function
+
+    ''' <summary>メッセージループを回しながら cond を待つ（最長 ms）。</summary>
+    Public Shared Sub WaitFor(ByVal cond As Func(Of Boolean), Optional ByVal ms As Integer = 10000)
+        Dim sw As Stopwatch = Stopwatch.StartNew()
+        Do Until cond()
+            If sw.ElapsedMilliseconds > ms Then Throw New TimeoutException("条件を待てませんでした")
+            Application.DoEvents()
+            Thread.Sleep(5)
+        Loop
+    End Sub
+
+    Public Shared Function Ctl(Of T As Control)(ByVal frm As Form, ByVal name As String) As T
+        Return DirectCast(frm.Controls.Find(name, True)(0), T)
+    End Function
+
+    ''' <summary>フォームの非公開イベント処理を呼ぶ（キー入力など）。</summary>
+    Public Shared Sub Raise(ByVal frm As Form, ByVal handler As String, ByVal e As EventArgs)
+        frm.GetType().GetMethod(handler, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(frm, New Object() {frm, e})
+    End Sub
+
+    Public Shared Sub Enter(ByVal frm As Form, ByVal box As String, ByVal text As String)
+        Ctl(Of Control)(frm, box).Text = text
+        Raise(frm, box & "_KeyDown", New KeyEventArgs(Keys.Enter))
+    End Sub
+
+    Private Sub AnswerBoxes(ByVal sender As Object, ByVal e As EventArgs)
+        For Each f As Form In Application.OpenForms.Cast(Of Form).ToArray()
+            If f.GetType().Name = "MessageBoxForm" AndAlso f.Visible Then
+                Boxes.Add(CStr(f.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f)))
+                f.DialogResult = Answer
+            End If
+        Next
+    End Sub
+End Class
