@@ -1,3 +1,5 @@
+Imports System.Net.Sockets
+
 Public Class LinkTests
 
     <Fact>
@@ -9,6 +11,102 @@ Public Class LinkTests
                         Assert.Contains("0.00～84.00V", main.ToolStripStatusLabel1.Text)
                         Assert.Equal(84D, Harness.Ctl(Of NumericUpDown)(h.Forms.frmControl, "udVolt").Maximum)
                     End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub PollingBringsTheMeasurements()
+        Harness.Run(Sub(h)
+                        ' 接続前に装置を出力ON (10Ω負荷で 5V / 0.5A, CV)
+                        Using tc As New TcpClient("127.0.0.1", h.Unit.Port)
+                            Dim b = System.Text.Encoding.ASCII.GetBytes("ADDR 1;:VOLT 5;:CURR 1;:OUTP ON" & vbCrLf)
+                            tc.GetStream().Write(b, 0, b.Length)
+                            Harness.WaitFor(Function() h.Unit.Status <> 0)
+                        End Using
+                        h.Start()
+                        Harness.WaitFor(Function() h.Ps().dblMeasPow = 2.5 AndAlso h.Ps().lngStatus = frmMain.STAT_CV_STS)
+                        Assert.Equal(5.0, h.Ps().dblMeasVolt)
+                        Assert.Equal(0.5, h.Ps().dblMeasCurr)
+                        Assert.Equal(frmMain.OUT_ON, h.Ps().intOutput)
+                    End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub SettingsFromTheControlWindowReachTheUnit()
+        Harness.Run(Sub(h)
+                        h.Start()
+                        Dim ctrl = h.Forms.frmControl
+                        Harness.Ctl(Of NumericUpDown)(ctrl, "udVolt").Value = 12.5D
+                        Harness.Raise(ctrl, "btnSetVolt_Click", EventArgs.Empty)
+                        Harness.Ctl(Of NumericUpDown)(ctrl, "udCurr").Value = 2.25D
+                        Harness.Raise(ctrl, "btnSetCurr_Click", EventArgs.Empty)
+                        Harness.Ctl(Of NumericUpDown)(ctrl, "udDeltaR").Value = 0.5D
+                        Harness.Raise(ctrl, "btnSetDeltaR_Click", EventArgs.Empty)
+                        Harness.Enter(ctrl, "txtOvp", "60")
+                        Harness.Enter(ctrl, "txtOcp", "99")
+                        Harness.WaitFor(Function() h.Unit.Value("CURR:PROT") <> "0")
+                        Assert.Equal("12.5", h.Unit.Value("VOLT"))
+                        Assert.Equal("2.25", h.Unit.Value("CURR"))
+                        Assert.Equal("0.5", h.Unit.Value("RES"))
+                        Assert.Equal("60", h.Unit.Value("VOLT:PROT"))
+                        ' OCP は装置の上限 44A に抑えられる
+                        Assert.Equal("44", h.Unit.Value("CURR:PROT"))
+                    End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub OutputOnAndOffReachTheUnitAndTheMeasurementsFollow()
+        Harness.Run(Sub(h)
+                        h.Start()
+                        Dim ctrl = h.Forms.frmControl
+                        Harness.Ctl(Of NumericUpDown)(ctrl, "udVolt").Value = 8D
+                        Harness.Raise(ctrl, "btnSetVolt_Click", EventArgs.Empty)
+                        Harness.Ctl(Of NumericUpDown)(ctrl, "udCurr").Value = 4D
+                        Harness.Raise(ctrl, "btnSetCurr_Click", EventArgs.Empty)
+                        Harness.WaitFor(Function() h.Unit.Value("CURR") = "4")
+                        Harness.Raise(ctrl, "btnOutOn_Click", EventArgs.Empty)
+                        Harness.WaitFor(Function() h.Ps().dblMeasVolt = 8 AndAlso h.Ps().dblMeasCurr = 0.8)
+                        Assert.Equal("1", h.Unit.Value("OUTP"))
+                        Harness.Raise(ctrl, "btnOutOff_Click", EventArgs.Empty)
+                        Harness.WaitFor(Function() h.Ps().dblMeasVolt = 0)
+                        Assert.Equal("0", h.Unit.Value("OUTP"))
+                    End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub NoUnitAtTheAddressLeavesItUnconnectedUntilAReconnectFindsOne()
+        Harness.Run(Sub(h)
+                        Dim main = h.Start(False)
+                        Dim cmbAddr = Harness.Ctl(Of ComboBox)(h.Forms.frmControl, "cmbAddr")
+                        Harness.WaitFor(Function() main.ToolStripStatusLabel1.Text = "(未接続)" AndAlso cmbAddr.Enabled)
+                        Assert.Equal(frmMain.AppStateNum.APP_OFFLINE, main.intAppStat)
+
+                        ' コントロール画面でアドレス 2 を選ぶと、そのアドレスへつなぎ直す
+                        cmbAddr.SelectedIndex = 1
+                        Harness.Raise(h.Forms.frmControl, "cmbAddr_SelectionChangeCommitted", EventArgs.Empty)
+                        Harness.WaitFor(Function() h.Ps().strName = "ZX400L")
+                        Assert.Contains("ADDR 2", h.Unit.Commands())
+
+                        ' 装置が消えると未接続になり、"(未接続)" のクリックで再び装置につながる
+                        Dim port = h.Unit.Port
+                        h.Unit.Stop()
+                        Harness.WaitFor(Function() main.ToolStripStatusLabel1.Text = "(未接続)", 20000)
+                        h.Unit = New PowerSupply.Unit(port, 2)
+                        h.Unit.Start()
+                        Harness.Raise(main, "ToolStripStatusLabel1_Click", EventArgs.Empty)
+                        Harness.WaitFor(Function() main.ToolStripStatusLabel1.Text.Contains("84.00V"))
+                        Assert.Equal(frmMain.AppStateNum.APP_PROGRAM_STOP, main.intAppStat)
+                    End Sub, New PowerSupply.Unit(0, 2))
+    End Sub
+
+    <Fact>
+    Public Sub AnIdentityThatIsNotAcceptedTakesTheLinkOffline()
+        Harness.Run(Sub(h)
+                        Dim main = h.Start(False)
+                        Harness.WaitFor(Function() h.Boxes.Count > 0)
+                        Assert.Contains("専用です", h.Boxes(0))
+                        Harness.WaitFor(Function() main.ToolStripStatusLabel1.Text = "(未接続)")
+                        Assert.Equal(frmMain.AppStateNum.APP_OFFLINE, main.intAppStat)
+                    End Sub, New PowerSupply.Unit(0, 1, "OTHER,PS100,1,1.0"))
     End Sub
 
 End Class
