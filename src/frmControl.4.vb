@@ -769,7 +769,11 @@ Partial Public Class frmControl
             If intMyCol <> 3 Then
                 intCol = intMyCol
                 intRow = intMyRow
+                ' Mono raises CellValueChanged again when CellDataCheck writes back an equal value, so
+                ' the nested call skips its check as it does while pasting.
+                blnDownCtrV = True
                 CellDataCheck()
+                blnDownCtrV = False
             End If
         End If
 

@@ -2755,9 +2755,11 @@ EXITPOINT:
         End If
         '------------------------------------------
         If mfLogData.blnMeasFileEna AndAlso cpConfig.blnFileSave Then
-            ' The first tick with logging on restarts the file index at 1 and the row count at 0.
+            ' The first tick with logging on restarts the file index at 1 and the row count at 0, and
+            ' takes the start time that names the file and counts the elapsed time.
             If Not mfLogData.blnInitDone Then
                 mfLogData.blnInitDone = True
+                mfLogData.dtStartDate = DateTime.Now
                 mfLogData.intFileIndex = 1
                 mfLogData.lngCount = 0
             End If

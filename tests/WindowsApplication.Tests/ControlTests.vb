@@ -1,0 +1,217 @@
+Imports System.IO
+
+Public Class ControlTests
+
+    ''' <summary>プログラム表に行を入れる（セルを選んでから値を入れる、利用者の編集と同じ道筋）。</summary>
+    Friend Shared Sub SetRow(ByVal ctrl As frmControl, ByVal row As Integer, ByVal volt As String, ByVal curr As String, ByVal time As String, ByVal func As String)
+        Dim dgv = ctrl.DataGridView1
+        Dim values() As String = {volt, curr, time, func}
+        For col = 0 To 3
+            dgv.CurrentCell = dgv(col, row)
+            dgv(col, row).Value = values(col)
+        Next
+    End Sub
+
+    Private Shared Sub StartProgram(ByVal h As Harness)
+        Harness.Raise(h.Forms.frmControl, "btnPrgStart_Click", EventArgs.Empty)
+        Harness.WaitFor(Function() h.Forms.frmMain.intAppStat = frmMain.AppStateNum.APP_PROGRAM_RUN)
+    End Sub
+
+    <Fact>
+    Public Sub EditingTheGridFormatsAndMarksCellsAndStartRefusesBadPrograms()
+        Global.WindowsApplication.My.MySettings.Default.chkSoftVoltLim = True
+        Global.WindowsApplication.My.MySettings.Default.SoftVoltMAX = 50
+        Try
+            Harness.Run(Sub(h)
+                            h.Start()
+                            Dim ctrl = h.Forms.frmControl
+                            Dim dgv = ctrl.DataGridView1
+                            Harness.Raise(ctrl, "btnPrgStart_Click", EventArgs.Empty)
+                            Assert.Contains("有効なプログラム編集行がありません。", h.Boxes.Last())
+
+                            SetRow(ctrl, 0, "abc", "2.5", "2", "")
+                            Assert.Null(dgv(0, 0).Value)
+                            Assert.Equal("2.50", dgv(1, 0).Value)
+                            Assert.Equal("2.00", dgv(2, 0).Value)
+                            dgv.CurrentCell = dgv(3, 0)
+                            Harness.Raise(ctrl, "ToolStripMenuItem2_Click", EventArgs.Empty)
+                            Assert.Equal("スイープ", dgv(3, 0).Value)
+
+                            SetRow(ctrl, 1, "60", "1", "1", "ステップ")
+                            Assert.Equal("60", dgv(0, 1).Value)
+                            Assert.Equal(Color.Orange, dgv(0, 1).Style.BackColor)
+                            Harness.Raise(ctrl, "btnPrgStart_Click", EventArgs.Empty)
+                            Assert.Contains("ソフトウェアリミッター", h.Boxes.Last())
+
+                            SetRow(ctrl, 1, "90", "1", "1", "ステップ")
+                            Assert.Equal(Color.Red, dgv(0, 1).Style.BackColor)
+                            Harness.Raise(ctrl, "btnPrgStart_Click", EventArgs.Empty)
+                            Assert.Contains("装置の定格を超える値", h.Boxes.Last())
+                            Assert.Equal(frmMain.AppStateNum.APP_PROGRAM_STOP, h.Forms.frmMain.intAppStat)
+                        End Sub)
+        Finally
+            Global.WindowsApplication.My.MySettings.Default.chkSoftVoltLim = False
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub ProgramDataSavedOpensAgainAndAFileWithoutHeaderIsRefused()
+        Dim file As String = Path.GetTempFileName()
+        Try
+            Harness.Run(Sub(h)
+                            h.Start()
+                            Dim main = h.Forms.frmMain
+                            Dim ctrl = h.Forms.frmControl
+                            SetRow(ctrl, 0, "5", "1", "0.5", "ステップ")
+                            SetRow(ctrl, 1, "10", "2", "1", "スイープ")
+                            ctrl.txtPrgLoop.Text = "3"
+                            ctrl.cmbPrgMode.SelectedIndex = 1
+                            Harness.Enter(ctrl, "txtVoltUp", "70")
+                            Harness.Enter(ctrl, "txtCurrUp", "20")
+                            GetType(frmMain).GetMethod("SaveEditFile", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(main, New Object() {file})
+
+                            h.Answer = DialogResult.No
+                            Harness.Raise(main, "tsmiNew_Click", EventArgs.Empty)
+                            ctrl.cmbPrgMode.SelectedIndex = 0
+                            ctrl.txtVoltUp.Text = ""
+                            Assert.Equal("", ctrl.DataGridView1(0, 1).Value)
+                            Assert.Equal("1", ctrl.txtPrgLoop.Text)
+
+                            Dim open = GetType(frmMain).GetMethod("OpenEditFile", BindingFlags.NonPublic Or BindingFlags.Instance)
+                            Assert.True(CBool(open.Invoke(main, New Object() {file})))
+                            Assert.Equal("10.00", ctrl.DataGridView1(0, 1).Value)
+                            Assert.Equal("1.00", ctrl.DataGridView1(2, 1).Value)
+                            Assert.Equal("スイープ", ctrl.DataGridView1(3, 1).Value)
+                            Assert.Equal("3", ctrl.txtPrgLoop.Text)
+                            Assert.Equal(1, ctrl.cmbPrgMode.SelectedIndex)
+                            Assert.Equal("70.0", ctrl.txtVoltUp.Text)
+
+                            IO.File.WriteAllLines(file, {"5.0", "2.0"})
+                            Assert.False(CBool(open.Invoke(main, New Object() {file})))
+                            Assert.NotEqual("5.0", ctrl.txtOvp.Text)
+                        End Sub)
+        Finally
+            IO.File.Delete(file)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub AProgramRunsItsRowsInOrderForItsLoopsAndEnds()
+        Harness.Run(Sub(h)
+                        h.Start()
+                        Dim ctrl = h.Forms.frmControl
+                        SetRow(ctrl, 0, "5", "1", "0.3", "ステップ")
+                        SetRow(ctrl, 1, "10", "1", "0.3", "スイープ")
+                        SetRow(ctrl, 2, "0", "1", "0.3", "OUT OFF")
+                        ctrl.txtPrgLoop.Text = "2"
+                        Dim sw = Stopwatch.StartNew()
+                        StartProgram(h)
+                        Harness.WaitFor(Function() h.Forms.frmMain.intAppStat = frmMain.AppStateNum.APP_PROGRAM_STOP AndAlso Harness.Ctl(Of Button)(ctrl, "btnPrgStart").Enabled)
+                        Assert.InRange(sw.ElapsedMilliseconds, 1700, 6000)
+                        Dim cmds = h.Unit.Commands().SkipWhile(Function(c) c <> "SYST:COMM:SER:PACE OFF").ToList()
+                        Dim expected() As String = {"VOLT 5.00", "OUTP ON", "OUTP:MODE 2", "VOLT:SLEW:RIS 16.67", "VOLT 10.00", "OUTP OFF", "VOLT 0.00",
+                                                    "VOLT 5.00", "OUTP ON", "OUTP:MODE 2", "VOLT 10.00", "OUTP OFF", "VOLT 0.00"}
+                        Dim i = 0
+                        For Each c In cmds
+                            If i < expected.Length AndAlso c = expected(i) Then i += 1
+                        Next
+                        Assert.Equal(expected.Length, i)
+                    End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub PauseResumeAndStopWithOutputOffOnStop()
+        Harness.Run(Sub(h)
+                        h.Start()
+                        Dim ctrl = h.Forms.frmControl
+                        SetRow(ctrl, 0, "5", "1", "30", "ステップ")
+                        ctrl.chkProgStop.Checked = True
+                        StartProgram(h)
+                        Harness.WaitFor(Function() h.Unit.Value("OUTP") = "1")
+                        Harness.Raise(ctrl, "btnPrgPause_Click", EventArgs.Empty)
+                        Harness.WaitFor(Function() h.Forms.frmMain.intAppStat = frmMain.AppStateNum.APP_PROGRAM_PAUSE)
+                        StartProgram(h)
+                        Assert.Contains("再開", h.Boxes.Last())
+                        Harness.Raise(ctrl, "btnPrgStop_Click", EventArgs.Empty)
+                        Harness.WaitFor(Function() h.Forms.frmMain.intAppStat = frmMain.AppStateNum.APP_PROGRAM_STOP AndAlso h.Unit.Value("OUTP") = "0")
+                    End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub WithoutHardwareSlewASweepIsSteppedBySoftware()
+        Harness.Run(Sub(h)
+                        h.Start()
+                        Dim psp = h.Ps()
+                        psp.blnSlew_Ena = False
+                        h.Forms.frmMain.SetPsParam(psp)
+                        Dim ctrl = h.Forms.frmControl
+                        SetRow(ctrl, 0, "0", "1", "0.1", "ステップ")
+                        SetRow(ctrl, 1, "10", "1", "1", "スイープ")
+                        StartProgram(h)
+                        Harness.WaitFor(Function() h.Forms.frmMain.intAppStat = frmMain.AppStateNum.APP_PROGRAM_STOP)
+                        Dim steps = h.Unit.Commands().Where(Function(c) c.StartsWith("VOLT ")).Select(Function(c) Val(c.Substring(5))).Where(Function(v) v > 0 AndAlso v < 10).Distinct().Count()
+                        Assert.InRange(steps, 5, 12)
+                        Assert.DoesNotContain("OUTP:MODE 2", h.Unit.Commands())
+                    End Sub)
+    End Sub
+
+    <Theory>
+    <InlineData("txtVoltUp", "3", "電圧上限", False)>
+    <InlineData("txtCurrUp", "0.2", "電流上限", False)>
+    <InlineData("txtVoltLo", "3", "電圧下限", True)>
+    Public Sub AStopConditionSwitchesTheOutputOffAndIsLogged(ByVal box As String, ByVal limit As String, ByVal log As String, ByVal lowerAfterOn As Boolean)
+        Harness.Run(Sub(h)
+                        h.Start()
+                        Dim ctrl = h.Forms.frmControl
+                        Harness.Ctl(Of NumericUpDown)(ctrl, "udVolt").Value = 5D
+                        Harness.Raise(ctrl, "btnSetVolt_Click", EventArgs.Empty)
+                        Harness.Ctl(Of NumericUpDown)(ctrl, "udCurr").Value = 1D
+                        Harness.Raise(ctrl, "btnSetCurr_Click", EventArgs.Empty)
+                        Harness.Enter(ctrl, box, limit)
+                        Harness.WaitFor(Function() h.Unit.Value("CURR") = "1")
+                        Harness.Raise(ctrl, "btnOutOn_Click", EventArgs.Empty)
+                        If lowerAfterOn Then
+                            Harness.WaitFor(Function() h.Ps().dblMeasVolt = 5)
+                            Harness.Ctl(Of NumericUpDown)(ctrl, "udVolt").Value = 1D
+                            Harness.Raise(ctrl, "btnSetVolt_Click", EventArgs.Empty)
+                        End If
+                        Harness.WaitFor(Function() h.Forms.frmMonitor.txtLog.Text.Contains(log))
+                        Harness.WaitFor(Function() h.Unit.Value("OUTP") = "0")
+                    End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub MeasurementsAreLoggedToCsvOnceASecondWhileTheOutputIsOn()
+        Dim dir = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N"))
+        Directory.CreateDirectory(dir)
+        Global.WindowsApplication.My.MySettings.Default.FileSave = True
+        Global.WindowsApplication.My.MySettings.Default.FilePath = dir
+        Try
+            Harness.Run(Sub(h)
+                            h.Start()
+                            Dim ctrl = h.Forms.frmControl
+                            Harness.Ctl(Of NumericUpDown)(ctrl, "udVolt").Value = 5D
+                            Harness.Raise(ctrl, "btnSetVolt_Click", EventArgs.Empty)
+                            Harness.Ctl(Of NumericUpDown)(ctrl, "udCurr").Value = 1D
+                            Harness.Raise(ctrl, "btnSetCurr_Click", EventArgs.Empty)
+                            Harness.WaitFor(Function() h.Unit.Value("CURR") = "1")
+                            Harness.Raise(ctrl, "btnOutOn_Click", EventArgs.Empty)
+                            Harness.WaitFor(Function() Directory.GetFiles(dir).Length = 1 AndAlso New FileInfo(Directory.GetFiles(dir)(0)).Length > 0 AndAlso IO.File.ReadAllLines(Directory.GetFiles(dir)(0)).Length >= 4)
+                            Dim lines = IO.File.ReadAllLines(Directory.GetFiles(dir)(0))
+                            Assert.Equal("時刻,経過時間,アドレス,計測電圧,計測電流,計測電力,CVCC,状態,", lines(0))
+                            Assert.Matches("^\d{8}_\d{6}_0001\.csv$", Path.GetFileName(Directory.GetFiles(dir)(0)))
+                            Assert.Matches("^\S+ \S+,0:00:0[0-3],1,5\.00,0\.50,2\.50,CV,00001$", lines(3))
+                            Dim t1 = DateTime.Parse(lines(2).Split(","c)(0)), t2 = DateTime.Parse(lines(3).Split(","c)(0))
+                            Assert.Equal(1.0, (t2 - t1).TotalSeconds)
+                        End Sub)
+        Finally
+            Global.WindowsApplication.My.MySettings.Default.FileSave = False
+            Global.WindowsApplication.My.MySettings.Default.FilePath = ""
+            For Each f In Directory.GetFiles(dir)
+                IO.File.SetAttributes(f, FileAttributes.Normal)
+            Next
+            Directory.Delete(dir, True)
+        End Try
+    End Sub
+
+End Class
