@@ -162,18 +162,11 @@ Public Class ControlTests
     Public Sub AStopConditionSwitchesTheOutputOffAndIsLogged(ByVal box As String, ByVal limit As String, ByVal log As String, ByVal lowerAfterOn As Boolean)
         Harness.Run(Sub(h)
                         h.Start()
-                        Dim ctrl = h.Forms.frmControl
-                        Harness.Ctl(Of NumericUpDown)(ctrl, "udVolt").Value = 5D
-                        Harness.Raise(ctrl, "btnSetVolt_Click", EventArgs.Empty)
-                        Harness.Ctl(Of NumericUpDown)(ctrl, "udCurr").Value = 1D
-                        Harness.Raise(ctrl, "btnSetCurr_Click", EventArgs.Empty)
-                        Harness.Enter(ctrl, box, limit)
-                        Harness.WaitFor(Function() h.Unit.Value("CURR") = "1")
-                        Harness.Raise(ctrl, "btnOutOn_Click", EventArgs.Empty)
+                        Harness.Enter(h.Forms.frmControl, box, limit)
+                        h.OutputOn(5, 1)
                         If lowerAfterOn Then
                             Harness.WaitFor(Function() h.Ps().dblMeasVolt = 5)
-                            Harness.Ctl(Of NumericUpDown)(ctrl, "udVolt").Value = 1D
-                            Harness.Raise(ctrl, "btnSetVolt_Click", EventArgs.Empty)
+                            h.Send("udVolt", 1)
                         End If
                         Harness.WaitFor(Function() h.Forms.frmMonitor.txtLog.Text.Contains(log))
                         Harness.WaitFor(Function() h.Unit.Value("OUTP") = "0")
@@ -189,13 +182,7 @@ Public Class ControlTests
         Try
             Harness.Run(Sub(h)
                             h.Start()
-                            Dim ctrl = h.Forms.frmControl
-                            Harness.Ctl(Of NumericUpDown)(ctrl, "udVolt").Value = 5D
-                            Harness.Raise(ctrl, "btnSetVolt_Click", EventArgs.Empty)
-                            Harness.Ctl(Of NumericUpDown)(ctrl, "udCurr").Value = 1D
-                            Harness.Raise(ctrl, "btnSetCurr_Click", EventArgs.Empty)
-                            Harness.WaitFor(Function() h.Unit.Value("CURR") = "1")
-                            Harness.Raise(ctrl, "btnOutOn_Click", EventArgs.Empty)
+                            h.OutputOn(5, 1)
                             Harness.WaitFor(Function() Directory.GetFiles(dir).Length = 1 AndAlso New FileInfo(Directory.GetFiles(dir)(0)).Length > 0 AndAlso IO.File.ReadAllLines(Directory.GetFiles(dir)(0)).Length >= 4)
                             Dim lines = IO.File.ReadAllLines(Directory.GetFiles(dir)(0))
                             Assert.Equal("時刻,経過時間,アドレス,計測電圧,計測電流,計測電力,CVCC,状態,", lines(0))

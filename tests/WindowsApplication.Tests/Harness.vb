@@ -83,6 +83,20 @@ Friend Class Harness
         Raise(frm, box & "_KeyDown", New KeyEventArgs(Keys.Enter))
     End Sub
 
+    ''' <summary>コントロール画面の入力欄に値を入れ、送信ボタンを押す。</summary>
+    Public Sub Send(ByVal box As String, ByVal value As Decimal)
+        Ctl(Of NumericUpDown)(Forms.frmControl, box).Value = value
+        Raise(Forms.frmControl, "btnSet" & box.Substring(2) & "_Click", EventArgs.Empty)
+    End Sub
+
+    ''' <summary>電圧・電流を送り、装置に届いてから出力をONにする。</summary>
+    Public Sub OutputOn(ByVal volt As Decimal, ByVal curr As Decimal)
+        Send("udVolt", volt)
+        Send("udCurr", curr)
+        WaitFor(Function() Val(Unit.Value("VOLT")) = volt AndAlso Val(Unit.Value("CURR")) = curr)
+        Raise(Forms.frmControl, "btnOutOn_Click", EventArgs.Empty)
+    End Sub
+
     Private Sub AnswerBoxes(ByVal sender As Object, ByVal e As EventArgs)
         For Each f As Form In Application.OpenForms.Cast(Of Form).ToArray()
             If f.GetType().Name = "MessageBoxForm" AndAlso f.Visible Then

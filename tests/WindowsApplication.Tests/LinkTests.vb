@@ -35,12 +35,9 @@ Public Class LinkTests
         Harness.Run(Sub(h)
                         h.Start()
                         Dim ctrl = h.Forms.frmControl
-                        Harness.Ctl(Of NumericUpDown)(ctrl, "udVolt").Value = 12.5D
-                        Harness.Raise(ctrl, "btnSetVolt_Click", EventArgs.Empty)
-                        Harness.Ctl(Of NumericUpDown)(ctrl, "udCurr").Value = 2.25D
-                        Harness.Raise(ctrl, "btnSetCurr_Click", EventArgs.Empty)
-                        Harness.Ctl(Of NumericUpDown)(ctrl, "udDeltaR").Value = 0.5D
-                        Harness.Raise(ctrl, "btnSetDeltaR_Click", EventArgs.Empty)
+                        h.Send("udVolt", 12.5D)
+                        h.Send("udCurr", 2.25D)
+                        h.Send("udDeltaR", 0.5D)
                         Harness.Enter(ctrl, "txtOvp", "60")
                         Harness.Enter(ctrl, "txtOcp", "99")
                         Harness.WaitFor(Function() h.Unit.Value("CURR:PROT") <> "0")
@@ -57,16 +54,10 @@ Public Class LinkTests
     Public Sub OutputOnAndOffReachTheUnitAndTheMeasurementsFollow()
         Harness.Run(Sub(h)
                         h.Start()
-                        Dim ctrl = h.Forms.frmControl
-                        Harness.Ctl(Of NumericUpDown)(ctrl, "udVolt").Value = 8D
-                        Harness.Raise(ctrl, "btnSetVolt_Click", EventArgs.Empty)
-                        Harness.Ctl(Of NumericUpDown)(ctrl, "udCurr").Value = 4D
-                        Harness.Raise(ctrl, "btnSetCurr_Click", EventArgs.Empty)
-                        Harness.WaitFor(Function() h.Unit.Value("CURR") = "4")
-                        Harness.Raise(ctrl, "btnOutOn_Click", EventArgs.Empty)
+                        h.OutputOn(8, 4)
                         Harness.WaitFor(Function() h.Ps().dblMeasVolt = 8 AndAlso h.Ps().dblMeasCurr = 0.8)
                         Assert.Equal("1", h.Unit.Value("OUTP"))
-                        Harness.Raise(ctrl, "btnOutOff_Click", EventArgs.Empty)
+                        Harness.Raise(h.Forms.frmControl, "btnOutOff_Click", EventArgs.Empty)
                         Harness.WaitFor(Function() h.Ps().dblMeasVolt = 0)
                         Assert.Equal("0", h.Unit.Value("OUTP"))
                     End Sub)

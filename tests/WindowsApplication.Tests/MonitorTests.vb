@@ -1,20 +1,10 @@
 Public Class MonitorTests
 
-    Private Shared Sub OutputOn(ByVal h As Harness, ByVal volt As Decimal, ByVal curr As Decimal)
-        Dim ctrl = h.Forms.frmControl
-        Harness.Ctl(Of NumericUpDown)(ctrl, "udVolt").Value = volt
-        Harness.Raise(ctrl, "btnSetVolt_Click", EventArgs.Empty)
-        Harness.Ctl(Of NumericUpDown)(ctrl, "udCurr").Value = curr
-        Harness.Raise(ctrl, "btnSetCurr_Click", EventArgs.Empty)
-        Harness.WaitFor(Function() Val(h.Unit.Value("CURR")) = curr)
-        Harness.Raise(ctrl, "btnOutOn_Click", EventArgs.Empty)
-    End Sub
-
     <Fact>
     Public Sub TheMonitorShowsTheUnitsMeasurements()
         Harness.Run(Sub(h)
                         h.Start()
-                        OutputOn(h, 6, 0.5D)
+                        h.OutputOn(6, 0.5D)
                         Dim mon = h.Forms.frmMonitor
                         Harness.WaitFor(Function() mon.lblVolt.Text = "5.00" AndAlso mon.lblCurr.Text = "0.50" AndAlso mon.lblPow.Text = "2.50")
                         Assert.Equal("CC", mon.lblMode.Text)
@@ -27,7 +17,7 @@ Public Class MonitorTests
         Harness.Run(Sub(h)
                         h.Start()
                         Harness.Enter(h.Forms.frmControl, "txtElapsedTime", "2")
-                        OutputOn(h, 5, 1)
+                        h.OutputOn(5, 1)
                         Dim mon = h.Forms.frmMonitor
                         Harness.WaitFor(Function() mon.lblElapsed.Text = "000:00:01")
                         Assert.Equal("1", h.Unit.Value("OUTP"))
