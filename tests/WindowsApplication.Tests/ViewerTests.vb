@@ -20,11 +20,11 @@ Public Class ViewerTests
                         Assert.Equal("0:5 10:5 10:5 15:8 15:0 20:0", Plot(view.ChartProgView))
                         Assert.Equal(20.0, view.ChartProgView.ChartAreas(0).AxisX.Maximum)
 
-                        ' 2 行目をステップに直すと描き直す（値のセルの書き換えは Mono では CellDataCheck が再帰するので機能の列で）
+                        ' 1 行目を 6V に直すと描き直す
                         Harness.Ctl(Of TabControl)(ctl, "tabControl").SelectedIndex = 1
-                        dgv.CurrentCell = dgv(3, 1)
-                        dgv(3, 1).Value = "ステップ"
-                        Assert.Equal("0:5 10:5 10:8 15:8 15:0 20:0", Plot(view.ChartProgView))
+                        dgv.CurrentCell = dgv(0, 0)
+                        dgv(0, 0).Value = "6"
+                        Assert.Equal("0:6 10:6 10:6 15:8 15:0 20:0", Plot(view.ChartProgView))
 
                         ' 1 行目の機能を消すと有効な行がない
                         dgv.CurrentCell = dgv(3, 0)
