@@ -41,14 +41,11 @@ Public Class ViewerTests
     Public Sub RealTimeViewerFollowsTheMeasurements()
         Harness.Run(Sub(h)
                         h.Start()
-                        Dim ctl = h.Forms.frmControl
                         h.Forms.frmMain.chkRealview.PerformClick()
                         Dim view = h.Forms.frmRealTimeViewer
                         Harness.WaitFor(Function() view.ChartVolt.Series(0).Points.Count > 0)
 
-                        Harness.Enter(ctl, "udVolt", "12")
-                        Harness.Enter(ctl, "udCurr", "5")
-                        Harness.Raise(ctl, "btnOutOn_Click", EventArgs.Empty)
+                        h.OutputOn(5, 1)
                         Harness.WaitFor(Function() h.Unit.MeasVolt > 0 AndAlso view.ChartVolt.Series(0).Points.Last().YValues(0) = h.Unit.MeasVolt)
                         Assert.Equal(0.0, view.ChartVolt.Series(0).Points(0).YValues(0))
                         Harness.WaitFor(Function() view.ChartCurr.Series(0).Points.Last().YValues(0) = h.Unit.MeasCurr)
