@@ -1116,8 +1116,9 @@ Partial Public Class frmMain
                 If frmFunction.Visible Then frmFunction.FunctionData(ssnStat, str)
         End Select
 
-        ' DataSendの応答待ちを終了する
+        ' DataSendの応答待ちを終了する（応答があったのでタイムアウトではない）
         tmMagange.lngTmo = 0
+        blnRcvTimeOut = False
         receiveDone.Set()
     End Sub
 

@@ -6,8 +6,7 @@ Public Class MonitorTests
                         h.Start()
                         h.OutputOn(6, 0.5D)
                         Dim mon = h.Forms.frmMonitor
-                        Harness.WaitFor(Function() mon.lblVolt.Text = "5.00" AndAlso mon.lblCurr.Text = "0.50" AndAlso mon.lblPow.Text = "2.50")
-                        Assert.Equal("CC", mon.lblMode.Text)
+                        Harness.WaitFor(Function() mon.lblVolt.Text = "5.00" AndAlso mon.lblCurr.Text = "0.50" AndAlso mon.lblPow.Text = "2.50" AndAlso mon.lblMode.Text = "CC")
                         Assert.Equal("ON", mon.lblOutp.Text)
                     End Sub)
     End Sub
