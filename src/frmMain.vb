@@ -511,7 +511,7 @@ Partial Public Class frmMain
     ''' <param name="text"></param>
     ''' <returns></returns>
     ''' <remarks></remarks>
-    Private Function Decrypt(ByVal text As String) As String
+    Friend Function Decrypt(ByVal text As String) As String
         Try
             Dim aes = New AesCryptoServiceProvider()
             aes.BlockSize = 128
