@@ -999,7 +999,7 @@ Partial Public Class frmMain
         ' Receiving starts only after a successful connect. A failed connect leaves the socket
         ' idle.
         If sockClient.Connected Then
-            sockClient.BeginReceive(soClientRcv.bytBuff, 0, 1024, SocketFlags.None, New AsyncCallback(AddressOf ReceiveCallback), soClientRcv)
+            sockClient.BeginReceive(soClientRcv.bytBuff, 0, 1024, SocketFlags.None, New AsyncCallback(AddressOf ReceiveCallback), sockClient)
         End If
     End Sub
 
@@ -1010,7 +1010,7 @@ Partial Public Class frmMain
     ''' <remarks></remarks>
     Private Sub ReceiveCallback(ByVal ar As IAsyncResult)
         Try
-            Dim intRecByte As Integer = Me.sockClient.EndReceive(ar)
+            Dim intRecByte As Integer = CType(ar.AsyncState, Socket).EndReceive(ar)
             Dim daad As DataAnalyzeDelegate = AddressOf DataAnalyze
 
             ' Zero bytes means the peer closed the connection, so the socket is closed and no
