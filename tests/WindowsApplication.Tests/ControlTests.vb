@@ -19,39 +19,35 @@ Public Class ControlTests
 
     <Fact>
     Public Sub EditingTheGridFormatsAndMarksCellsAndStartRefusesBadPrograms()
-        Global.WindowsApplication.My.MySettings.Default.chkSoftVoltLim = True
-        Global.WindowsApplication.My.MySettings.Default.SoftVoltMAX = 50
-        Try
-            Harness.Run(Sub(h)
-                            h.Start()
-                            Dim ctrl = h.Forms.frmControl
-                            Dim dgv = ctrl.DataGridView1
-                            Harness.Raise(ctrl, "btnPrgStart_Click", EventArgs.Empty)
-                            Assert.Contains("有効なプログラム編集行がありません。", h.Boxes.Last())
+        Harness.Run(Sub(h)
+                        Harness.Settings.chkSoftVoltLim = True
+                        Harness.Settings.SoftVoltMAX = 50
+                        h.Start()
+                        Dim ctrl = h.Forms.frmControl
+                        Dim dgv = ctrl.DataGridView1
+                        Harness.Raise(ctrl, "btnPrgStart_Click", EventArgs.Empty)
+                        Assert.Contains("有効なプログラム編集行がありません。", h.Boxes.Last())
 
-                            SetRow(ctrl, 0, "abc", "2.5", "2", "")
-                            Assert.Null(dgv(0, 0).Value)
-                            Assert.Equal("2.50", dgv(1, 0).Value)
-                            Assert.Equal("2.00", dgv(2, 0).Value)
-                            dgv.CurrentCell = dgv(3, 0)
-                            Harness.Raise(ctrl, "ToolStripMenuItem2_Click", EventArgs.Empty)
-                            Assert.Equal("スイープ", dgv(3, 0).Value)
+                        SetRow(ctrl, 0, "abc", "2.5", "2", "")
+                        Assert.Null(dgv(0, 0).Value)
+                        Assert.Equal("2.50", dgv(1, 0).Value)
+                        Assert.Equal("2.00", dgv(2, 0).Value)
+                        dgv.CurrentCell = dgv(3, 0)
+                        Harness.Raise(ctrl, "ToolStripMenuItem2_Click", EventArgs.Empty)
+                        Assert.Equal("スイープ", dgv(3, 0).Value)
 
-                            SetRow(ctrl, 1, "60", "1", "1", "ステップ")
-                            Assert.Equal("60", dgv(0, 1).Value)
-                            Assert.Equal(Color.Orange, dgv(0, 1).Style.BackColor)
-                            Harness.Raise(ctrl, "btnPrgStart_Click", EventArgs.Empty)
-                            Assert.Contains("ソフトウェアリミッター", h.Boxes.Last())
+                        SetRow(ctrl, 1, "60", "1", "1", "ステップ")
+                        Assert.Equal("60", dgv(0, 1).Value)
+                        Assert.Equal(Color.Orange, dgv(0, 1).Style.BackColor)
+                        Harness.Raise(ctrl, "btnPrgStart_Click", EventArgs.Empty)
+                        Assert.Contains("ソフトウェアリミッター", h.Boxes.Last())
 
-                            SetRow(ctrl, 1, "90", "1", "1", "ステップ")
-                            Assert.Equal(Color.Red, dgv(0, 1).Style.BackColor)
-                            Harness.Raise(ctrl, "btnPrgStart_Click", EventArgs.Empty)
-                            Assert.Contains("装置の定格を超える値", h.Boxes.Last())
-                            Assert.Equal(frmMain.AppStateNum.APP_PROGRAM_STOP, h.Forms.frmMain.intAppStat)
-                        End Sub)
-        Finally
-            Global.WindowsApplication.My.MySettings.Default.chkSoftVoltLim = False
-        End Try
+                        SetRow(ctrl, 1, "90", "1", "1", "ステップ")
+                        Assert.Equal(Color.Red, dgv(0, 1).Style.BackColor)
+                        Harness.Raise(ctrl, "btnPrgStart_Click", EventArgs.Empty)
+                        Assert.Contains("装置の定格を超える値", h.Boxes.Last())
+                        Assert.Equal(frmMain.AppStateNum.APP_PROGRAM_STOP, h.Forms.frmMain.intAppStat)
+                    End Sub)
     End Sub
 
     <Fact>
@@ -177,10 +173,10 @@ Public Class ControlTests
     Public Sub MeasurementsAreLoggedToCsvOnceASecondWhileTheOutputIsOn()
         Dim dir = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N"))
         Directory.CreateDirectory(dir)
-        Global.WindowsApplication.My.MySettings.Default.FileSave = True
-        Global.WindowsApplication.My.MySettings.Default.FilePath = dir
         Try
             Harness.Run(Sub(h)
+                            Harness.Settings.FileSave = True
+                            Harness.Settings.FilePath = dir
                             h.Start()
                             h.OutputOn(5, 1)
                             Harness.WaitFor(Function() Directory.GetFiles(dir).Length = 1 AndAlso New FileInfo(Directory.GetFiles(dir)(0)).Length > 0 AndAlso IO.File.ReadAllLines(Directory.GetFiles(dir)(0)).Length >= 4)
@@ -192,8 +188,6 @@ Public Class ControlTests
                             Assert.Equal(1.0, (t2 - t1).TotalSeconds)
                         End Sub)
         Finally
-            Global.WindowsApplication.My.MySettings.Default.FileSave = False
-            Global.WindowsApplication.My.MySettings.Default.FilePath = ""
             For Each f In Directory.GetFiles(dir)
                 IO.File.SetAttributes(f, FileAttributes.Normal)
             Next

@@ -3,7 +3,7 @@ Public Class FormTests
     <Fact>
     Public Sub NoStoredKeyShowsKeyFormAndWrongKeyStartsNothing()
         Harness.Run(Sub(h)
-                        Dim settings = Global.WindowsApplication.My.MySettings.Default
+                        Dim settings = Harness.Settings
                         settings.UseIF = frmMain.IF_TCPIP
                         settings.HostIp = "127.0.0.1"
                         settings.HostPort = h.Unit.Port
@@ -36,7 +36,6 @@ Public Class FormTests
                             Harness.Ctl(Of CheckBox)(frm, "chkSoftVoltLim").Checked = True
                             Harness.Ctl(Of NumericUpDown)(frm, "nudSoftVoltMAX").Value = 10
                             Harness.Raise(frm, "btnOK_Click", EventArgs.Empty)
-                            Global.WindowsApplication.My.MySettings.Default.chkSoftVoltLim = False '保存される設定を後の試験に残さない
                             Harness.WaitFor(Function() main.ToolStripStatusLabel1.Text.StartsWith("127.0.0.1:" & u2.Port & " / 0.00～84.00V(0.000～10.000V), "))
                             Assert.Contains("*IDN?", u2.Commands())
                         End Sub)

@@ -11,6 +11,8 @@ Friend Class Harness
     ''' <summary>新しい UI スレッドで body を実行する。body の例外は呼び出し元に返す。</summary>
     Public Shared Sub Run(ByVal body As Action(Of Harness), Optional ByVal unit As PowerSupply.Unit = Nothing)
         Dim err As Exception = Nothing
+        ' 前の試験で保存された設定を既定値に戻す
+        Settings.Reset()
         Dim th As New Thread(Sub()
                                  Dim h As New Harness
                                  h.Unit = If(unit, New PowerSupply.Unit(0))
@@ -37,15 +39,21 @@ Friend Class Harness
 
     ''' <summary>ライセンス確認の後ろから、代役の電源へつないで起動する（接続完了まで待つ）。</summary>
     Public Function Start(Optional ByVal wait As Boolean = True) As frmMain
-        Global.WindowsApplication.My.MySettings.Default.UseIF = frmMain.IF_TCPIP
-        Global.WindowsApplication.My.MySettings.Default.HostIp = "127.0.0.1"
-        Global.WindowsApplication.My.MySettings.Default.HostPort = Unit.Port
+        Settings.UseIF = frmMain.IF_TCPIP
+        Settings.HostIp = "127.0.0.1"
+        Settings.HostPort = Unit.Port
         Dim main As frmMain = Global.WindowsApplication.My.MyProject.Forms.frmMain
         main.Show()
         main.InitializeSequence()
         If wait Then WaitFor(Function() Ps().dblMeasVolt = Unit.MeasVolt AndAlso Ctl(Of NumericUpDown)(Forms.frmControl, "udVolt").Maximum < 9999)
         Return main
     End Function
+
+    Public Shared ReadOnly Property Settings As Global.WindowsApplication.My.MySettings
+        Get
+            Return Global.WindowsApplication.My.MySettings.Default
+        End Get
+    End Property
 
     Public ReadOnly Property Forms As Global.WindowsApplication.My.MyProject.MyForms
         Get
