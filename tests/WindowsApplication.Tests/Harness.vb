@@ -32,8 +32,9 @@ Friend Class Harness
                                  End Try
                              End Sub)
         th.SetApartmentState(ApartmentState.STA)
+        th.IsBackground = True
         th.Start()
-        th.Join()
+        If Not th.Join(TimeSpan.FromMinutes(2)) Then Throw New TimeoutException("試験が終わりません")
         If err IsNot Nothing Then Throw New Exception(err.Message, err)
     End Sub
 
