@@ -1,4 +1,4 @@
-' 試験の土台: 1 試験ごとに新しい STA スレッドでプログラムの既定フォームを使い、電源の代役と TCP でつなぐ。
+' 試験の土台: 共有の STA スレッドでプログラムの既定フォームを使い、電源の代役と TCP でつなぐ。
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 
 Friend Class Harness
@@ -8,33 +8,52 @@ Friend Class Harness
     ''' <summary>メッセージボックスへの答え</summary>
     Public Answer As DialogResult = DialogResult.Yes
 
-    ''' <summary>新しい UI スレッドで body を実行する。body の例外は呼び出し元に返す。</summary>
+    ''' <summary>全試験で共有する UI スレッドと、その仕事の列（Mono の WinForms は UI スレッドを一つに保つ）</summary>
+    Private Shared ReadOnly qWork As New System.Collections.Concurrent.BlockingCollection(Of Action)
+    Private Shared thUi As Thread
+
+    ''' <summary>UI スレッドで body を実行する。フォームは試験ごとに破棄し、次の試験は新しい既定フォームを使う。</summary>
     Public Shared Sub Run(ByVal body As Action(Of Harness), Optional ByVal unit As PowerSupply.Unit = Nothing)
         Dim err As Exception = Nothing
+        Dim done As New ManualResetEventSlim(False)
         ' 前の試験で保存された設定を既定値に戻す
         Settings.Reset()
-        Dim th As New Thread(Sub()
-                                 Dim h As New Harness
-                                 h.Unit = If(unit, New PowerSupply.Unit(0))
-                                 h.Unit.Start()
-                                 Dim tmBox As New System.Windows.Forms.Timer With {.Interval = 50}
-                                 AddHandler tmBox.Tick, AddressOf h.AnswerBoxes
-                                 tmBox.Start()
-                                 Try
-                                     body(h)
-                                 Catch ex As Exception
-                                     err = ex
-                                 Finally
-                                     h.Answer = DialogResult.OK
-                                     Global.WindowsApplication.My.MyProject.Forms.frmMain.Close()
-                                     tmBox.Stop()
-                                     h.Unit.Stop()
-                                 End Try
-                             End Sub)
-        th.SetApartmentState(ApartmentState.STA)
-        th.IsBackground = True
-        th.Start()
-        If Not th.Join(TimeSpan.FromMinutes(2)) Then Throw New TimeoutException("試験が終わりません")
+        If thUi Is Nothing Then
+            thUi = New Thread(Sub()
+                                  For Each work In qWork.GetConsumingEnumerable()
+                                      work()
+                                  Next
+                              End Sub)
+            thUi.SetApartmentState(ApartmentState.STA)
+            thUi.IsBackground = True
+            thUi.Start()
+        End If
+        qWork.Add(Sub()
+                      Dim h As New Harness
+                      h.Unit = If(unit, New PowerSupply.Unit(0))
+                      h.Unit.Start()
+                      Dim tmBox As New System.Windows.Forms.Timer With {.Interval = 50}
+                      AddHandler tmBox.Tick, AddressOf h.AnswerBoxes
+                      tmBox.Start()
+                      Try
+                          body(h)
+                      Catch ex As Exception
+                          err = ex
+                      Finally
+                          h.Answer = DialogResult.OK
+                          h.Forms.frmMain.Close()
+                          h.Unit.Stop()
+                          For Each f In Application.OpenForms.Cast(Of Form).ToArray()
+                              f.Dispose()
+                          Next
+                          For Each fi In h.Forms.GetType().GetFields(BindingFlags.Public Or BindingFlags.NonPublic Or BindingFlags.Instance).Where(Function(x) GetType(Form).IsAssignableFrom(x.FieldType))
+                              If fi.GetValue(h.Forms) IsNot Nothing Then DirectCast(fi.GetValue(h.Forms), Form).Dispose()
+                          Next
+                          tmBox.Dispose()
+                          done.Set()
+                      End Try
+                  End Sub)
+        If Not done.Wait(TimeSpan.FromMinutes(2)) Then Throw New TimeoutException("試験が終わりません")
         If err IsNot Nothing Then Throw New Exception(err.Message, err)
     End Sub
 
@@ -46,7 +65,12 @@ Friend Class Harness
         Dim main As frmMain = Global.WindowsApplication.My.MyProject.Forms.frmMain
         main.Show()
         main.InitializeSequence()
-        If wait Then WaitFor(Function() Ps().dblMeasVolt = Unit.MeasVolt AndAlso Ctl(Of NumericUpDown)(Forms.frmControl, "udVolt").Maximum < 9999)
+        If wait Then
+            ' 高負荷で応答がタイムアウトより遅れて未接続になったときは、利用者と同じく "(未接続)" のクリックで一度だけつなぎ直す
+            WaitFor(Function() Ctl(Of NumericUpDown)(Forms.frmControl, "udVolt").Maximum < 9999 OrElse main.ToolStripStatusLabel1.Text = "(未接続)")
+            If main.ToolStripStatusLabel1.Text = "(未接続)" Then Raise(main, "ToolStripStatusLabel1_Click", EventArgs.Empty)
+            WaitFor(Function() Ps().dblMeasVolt = Unit.MeasVolt AndAlso Ctl(Of NumericUpDown)(Forms.frmControl, "udVolt").Maximum < 9999)
+        End If
         Return main
     End Function
 
