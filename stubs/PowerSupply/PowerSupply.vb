@@ -167,8 +167,8 @@ Public Class Unit
                     If strHead = "SYST:COMM:SER:PACE" Then blnAck = (strVal = "ACK")
                 End If
                 If blnAckNow Then strReply = "OK"
+                Measure()
             End If
-            Measure()
             Return strReply
         End SyncLock
     End Function
