@@ -7,6 +7,8 @@ Public Class Unit
 
 #Region "定数・変数"
     Public Const DEFAULT_IDN As String = "TORTENO,ZX400L,00000001,1.00"
+    Public Const POWER_ON_OVP As String = "88"                '電源投入時の OVP/OCP (既定機種 ZX400L の範囲の上限)
+    Public Const POWER_ON_OCP As String = "44"
     Public Const STAT_CV_STS As Integer = &H1
     Public Const STAT_CC_STS As Integer = &H2
     Public Const STAT_OVP_ALM As Integer = &H8
@@ -38,6 +40,8 @@ Public Class Unit
         If strField.Length > 2 Then dicSet("SYST:SER") = strField(2)
         dicSet("DEV:ADDR") = address.ToString
         dicSet("STAT:MEAS:PAR") = "0,1"                       'machine id,並列数
+        dicSet("VOLT:PROT") = POWER_ON_OVP
+        dicSet("CURR:PROT") = POWER_ON_OCP
         tlListener = New TcpListener(IPAddress.Loopback, port)
     End Sub
 

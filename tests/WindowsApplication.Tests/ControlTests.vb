@@ -81,6 +81,11 @@ Public Class ControlTests
                             Assert.Equal("3", ctrl.txtPrgLoop.Text)
                             Assert.Equal(1, ctrl.cmbPrgMode.SelectedIndex)
                             Assert.Equal("70.0", ctrl.txtVoltUp.Text)
+                            h.Answer = DialogResult.Yes
+                            StartProgram(h)
+                            Harness.WaitFor(Function() h.Unit.Value("OUTP") = "1")
+                            Harness.Raise(ctrl, "btnPrgStop_Click", EventArgs.Empty)
+                            Harness.WaitFor(Function() h.Forms.frmMain.intAppStat = frmMain.AppStateNum.APP_PROGRAM_STOP)
 
                             IO.File.WriteAllLines(file, {"5.0", "2.0"})
                             Assert.False(CBool(open.Invoke(main, New Object() {file})))

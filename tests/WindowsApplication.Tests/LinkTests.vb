@@ -39,14 +39,15 @@ Public Class LinkTests
                         h.Send("udCurr", 2.25D)
                         h.Send("udDeltaR", 0.5D)
                         Harness.Enter(ctrl, "txtOvp", "60")
-                        Harness.Enter(ctrl, "txtOcp", "99")
-                        Harness.WaitFor(Function() h.Unit.Value("CURR:PROT") <> "0")
+                        Harness.Enter(ctrl, "txtOcp", "20")
+                        Harness.WaitFor(Function() h.Unit.Value("CURR:PROT") = "20")
                         Assert.Equal("12.5", h.Unit.Value("VOLT"))
                         Assert.Equal("2.25", h.Unit.Value("CURR"))
                         Assert.Equal("0.5", h.Unit.Value("RES"))
                         Assert.Equal("60", h.Unit.Value("VOLT:PROT"))
                         ' OCP は装置の上限 44A に抑えられる
-                        Assert.Equal("44", h.Unit.Value("CURR:PROT"))
+                        Harness.Enter(ctrl, "txtOcp", "99")
+                        Harness.WaitFor(Function() h.Unit.Value("CURR:PROT") = "44")
                     End Sub)
     End Sub
 
