@@ -307,9 +307,6 @@ Partial Public Class frmMain
         REQ_SEQ_OUTP
     End Enum
 
-    ''' <summary>
-    ''' A one-shot request. ControlManager consumes it and sets it back to CTRL_NONE.
-    ''' </summary>
     Public Enum ProgramModeNum As Integer
         MODE_CV = frmMain.MODE_CV
         MODE_CC = frmMain.MODE_CC
@@ -321,6 +318,9 @@ Partial Public Class frmMain
         MODE_SWEEP = PRG_SWEEP
     End Enum
 
+    ''' <summary>
+    ''' A one-shot request. ControlManager consumes it and sets it back to CTRL_NONE.
+    ''' </summary>
     Public Enum ProgramCtrlNum As Integer
         CTRL_NONE
         CTRL_START
