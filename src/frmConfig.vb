@@ -26,7 +26,7 @@ Public Class frmConfig
     End Sub
 
     ''' <summary>
-    ''' 設定を保存して実行中のプログラムへ反映。通信設定が変わった場合は再接続
+    ''' 設定を保存して実行中のプログラムへ読み込む。通信設定が変わった場合は再接続
     ''' </summary>
     Private Sub btnOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOK.Click
         Dim cp As frmMain.ConfigParam = Nothing
@@ -54,28 +54,7 @@ Public Class frmConfig
         My.Settings.SoftCurrMAX = nudSoftCurrMAX.Value
         My.Settings.SoftCurrmin = nudSoftCurrmin.Value
         My.Settings.Save()
-
-        cp.intInterface = intIF
-        cp.strComName = cmbComName.Text
-        cp.intComRateIndex = cmbComRate.SelectedIndex
-        cp.intComRate = CInt(cmbComRate.Text)
-        cp.intComParity = cmbComParity.SelectedIndex
-        cp.strHostIp = txtHostIp.Text
-        cp.intHostPort = nudHostPort.Value
-        cp.strFilePath = txtFilePath.Text
-        cp.blnFileSave = chkFileSave.Checked
-        '保存先が無い場合はマイドキュメント（InitializeSequenceと同じ）
-        If IO.Directory.Exists(cp.strFilePath) = False Then
-            cp.strFilePath = System.Environment.GetFolderPath(Environment.SpecialFolder.Personal).ToString
-        End If
-        frmMain.SetConfig(cp)
-
-        frmMain.SWLimit.blnSoftVoltLim = chkSoftVoltLim.Checked
-        frmMain.SWLimit.dblSoftVoltMAX = nudSoftVoltMAX.Value
-        frmMain.SWLimit.dblSoftVoltmin = nudSoftVoltmin.Value
-        frmMain.SWLimit.blnSoftCurrLim = chkSoftCurrLim.Checked
-        frmMain.SWLimit.dblSoftCurrMAX = nudSoftCurrMAX.Value
-        frmMain.SWLimit.dblSoftCurrmin = nudSoftCurrmin.Value
+        frmMain.LoadConfig()
         frmMain.ToolStripStatusLabel1_change()
         frmControl.SWLimit_Property_check()
 

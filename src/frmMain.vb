@@ -533,16 +533,9 @@ Partial Public Class frmMain
     End Function
 
     ''' <summary>
-    ''' 初期処理
+    ''' 保存されている環境設定を cpConfig と SWLimit に読み込む
     ''' </summary>
-    ''' <remarks></remarks>
-    Public Sub InitializeSequence()
-
-        tsmiFile.Enabled = True
-        tsmiOption.Enabled = True
-        tsmiHelp.Enabled = True
-        tsmiAbout.Enabled = True
-        tsmiWindow.Enabled = True
+    Public Sub LoadConfig()
 
         cpConfig.intInterface = My.Settings.UseIF
         cpConfig.strComName = My.Settings.ComName
@@ -582,6 +575,22 @@ Partial Public Class frmMain
         If IO.Directory.Exists(cpConfig.strFilePath) = False Then
             cpConfig.strFilePath = System.Environment.GetFolderPath(Environment.SpecialFolder.Personal).ToString
         End If
+
+    End Sub
+
+    ''' <summary>
+    ''' 初期処理
+    ''' </summary>
+    ''' <remarks></remarks>
+    Public Sub InitializeSequence()
+
+        tsmiFile.Enabled = True
+        tsmiOption.Enabled = True
+        tsmiHelp.Enabled = True
+        tsmiAbout.Enabled = True
+        tsmiWindow.Enabled = True
+
+        LoadConfig()
 
         'RS232C / TCPIP コネクション作成処理
         Select Case cpConfig.intInterface
