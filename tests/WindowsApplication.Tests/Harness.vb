@@ -16,8 +16,10 @@ Friend Class Harness
     Public Shared Sub Run(ByVal body As Action(Of Harness), Optional ByVal unit As PowerSupply.Unit = Nothing)
         Dim err As Exception = Nothing
         Dim done As New ManualResetEventSlim(False)
-        ' 前の試験で保存された設定を既定値に戻す
-        Settings.Reset()
+        ' 前の試験で保存された設定を既定値に戻す (Mono の Reset は保存済みの値を読み直すので、一つずつ既定値を入れる)
+        For Each p As System.Configuration.SettingsProperty In Settings.Properties
+            Settings(p.Name) = System.ComponentModel.TypeDescriptor.GetConverter(p.PropertyType).ConvertFromInvariantString(CStr(p.DefaultValue))
+        Next
         If thUi Is Nothing Then
             thUi = New Thread(Sub()
                                   For Each work In qWork.GetConsumingEnumerable()
