@@ -76,6 +76,15 @@ Friend Class Harness
         Return main
     End Function
 
+    ''' <summary>つなぐ前に装置へ 1 行送り、最後のコマンドまで受けるのを待つ。</summary>
+    Public Sub Preset(ByVal line As String)
+        Using tc As New System.Net.Sockets.TcpClient("127.0.0.1", Unit.Port)
+            Dim b = System.Text.Encoding.ASCII.GetBytes(line & vbCrLf)
+            tc.GetStream().Write(b, 0, b.Length)
+            WaitFor(Function() Unit.Commands().Contains(line.Split({";:"}, StringSplitOptions.None).Last()))
+        End Using
+    End Sub
+
     Public Shared ReadOnly Property Settings As Global.WindowsApplication.My.MySettings
         Get
             Return Global.WindowsApplication.My.MySettings.Default

@@ -1,5 +1,3 @@
-Imports System.Net.Sockets
-
 Public Class LinkTests
 
     <Fact>
@@ -17,11 +15,7 @@ Public Class LinkTests
     Public Sub PollingBringsTheMeasurements()
         Harness.Run(Sub(h)
                         ' 接続前に装置を出力ON (10Ω負荷で 5V / 0.5A, CV)
-                        Using tc As New TcpClient("127.0.0.1", h.Unit.Port)
-                            Dim b = System.Text.Encoding.ASCII.GetBytes("ADDR 1;:VOLT 5;:CURR 1;:OUTP ON" & vbCrLf)
-                            tc.GetStream().Write(b, 0, b.Length)
-                            Harness.WaitFor(Function() h.Unit.Status <> 0)
-                        End Using
+                        h.Preset("ADDR 1;:VOLT 5;:CURR 1;:OUTP ON")
                         h.Start()
                         Harness.WaitFor(Function() h.Ps().dblMeasPow = 2.5 AndAlso h.Ps().lngStatus = frmMain.STAT_CV_STS)
                         Assert.Equal(5.0, h.Ps().dblMeasVolt)
