@@ -2450,8 +2450,8 @@ EXITPOINT:
                         End If
 
                         EnqueSend("OUTP:MODE 3", SendStateNum.WAIT_ACK)
-                        EnqueSend("CURR:SLEW:RIS " & pmPrgManage.dblSlew.ToString("F" & (pspPS(intDevAddr).intVolt_Digit).ToString), SendStateNum.WAIT_ACK)
-                        EnqueSend("CURR:SLEW:FALL " & pmPrgManage.dblSlew.ToString("F" & (pspPS(intDevAddr).intVolt_Digit).ToString), SendStateNum.WAIT_ACK)
+                        EnqueSend("CURR:SLEW:RIS " & pmPrgManage.dblSlew.ToString("F" & (pspPS(intDevAddr).intCurr_Digit).ToString), SendStateNum.WAIT_ACK)
+                        EnqueSend("CURR:SLEW:FALL " & pmPrgManage.dblSlew.ToString("F" & (pspPS(intDevAddr).intCurr_Digit).ToString), SendStateNum.WAIT_ACK)
                         EnqueSend("CURR " & row.dblCurr.ToString("F" & (pspPS(intDevAddr).intCurr_Digit).ToString), SendStateNum.WAIT_ACK)
                         EnqueSend("VOLT " & row.dblVolt.ToString("F" & (pspPS(intDevAddr).intVolt_Digit).ToString), SendStateNum.WAIT_ACK)
                         EnqueSend("OUTP ON", SendStateNum.WAIT_ACK)
@@ -2508,7 +2508,8 @@ EXITPOINT:
             Else
                 ' Each call moves the setpoint by the remaining distance divided by the remaining
                 ' steps. From 0 V to 10 V with 4 s left there are 40 steps, so this step is 0.25
-                ' V. Rising values are clamped at the target and falling ones at 0.
+                ' V. With less than one step left the step is larger than the distance, so rising
+                ' and falling values are both clamped at the target.
                 dblTempVolt = (row.dblVolt - pspPS(intDevAddr).dblVolt) / ((row.dblTime * 1000 - swProgram.ElapsedMilliseconds) / 100)
                 If pspPS(intDevAddr).dblVolt <= row.dblVolt Then
                     pspPS(intDevAddr).dblVolt += dblTempVolt
@@ -2517,8 +2518,8 @@ EXITPOINT:
                     End If
                 Else
                     pspPS(intDevAddr).dblVolt += dblTempVolt
-                    If pspPS(intDevAddr).dblVolt < 0 Then
-                        pspPS(intDevAddr).dblVolt = 0
+                    If pspPS(intDevAddr).dblVolt < row.dblVolt Then
+                        pspPS(intDevAddr).dblVolt = row.dblVolt
                     End If
                 End If
             End If
@@ -2538,8 +2539,8 @@ EXITPOINT:
                     End If
                 Else
                     pspPS(intDevAddr).dblCurr += dblTempVolt
-                    If pspPS(intDevAddr).dblCurr < 0 Then
-                        pspPS(intDevAddr).dblCurr = 0
+                    If pspPS(intDevAddr).dblCurr < row.dblCurr Then
+                        pspPS(intDevAddr).dblCurr = row.dblCurr
                     End If
                 End If
             End If
@@ -2550,8 +2551,10 @@ EXITPOINT:
 
     Private Sub ProgramRunToPause()
 
-        ' Stop, not Reset, so resuming keeps the elapsed time of the current row.
+        ' Stop, not Reset, so resuming keeps the elapsed time of the current row. While paused,
+        ' lngpreDateTime holds the ticks left in the row, and resuming makes it absolute again.
         swProgram.Stop()
+        lngpreDateTime -= DateTime.Now.Ticks
         ' A hardware-slew sweep is still ramping on the device, so the measured value is written
         ' back as the setpoint to hold the output where it is. Software sweeps need nothing, since
         ' ProgramRun is not called while paused.
@@ -2589,7 +2592,9 @@ EXITPOINT:
     Private Sub ProgramRunOnce()
 
         ' A zero tspnElapsedTime is taken as a fresh start, so the log start time is reset.
-        ' Otherwise the row timing starts from Now and the log keeps its start time.
+        ' Otherwise the row timing starts from Now and the log keeps its start time. The first row
+        ' is selected before its end time is taken.
+        pmPrgManage.intIndex = 0
         If tspnElapsedTime = TimeSpan.Zero Then
             mfLogData.dtStartDate = DateTime.Now
             ' dblTime is in seconds, and multiplying by 10,000,000 gives DateTime ticks. For
@@ -2599,7 +2604,6 @@ EXITPOINT:
             lngpreDateTime = DateTime.Now.Ticks + CLng(prPrgData(pmPrgManage.intIndex).dblTime * 10000000)
         End If
 
-        pmPrgManage.intIndex = 0
         pmPrgManage.lngLoop = 1
         swProgram.Reset()
         swProgram.Start()
@@ -2692,6 +2696,7 @@ EXITPOINT:
 
     Private Sub ProgramPauseToRun()
 
+        lngpreDateTime += DateTime.Now.Ticks
         swProgram.Start()
 
     End Sub
@@ -2952,7 +2957,7 @@ EXITPOINT:
                         If pmPrgManage.pcProgramCtrl = ProgramCtrlNum.CTRL_START Then
                             pmPrgManage.pcProgramCtrl = ProgramCtrlNum.CTRL_NONE
                             ProgramRunOnce()
-                        Else
+                        ElseIf intAppStat = AppStateNum.APP_PROGRAM_RUN Then
                             ProgramRun()
                         End If
 

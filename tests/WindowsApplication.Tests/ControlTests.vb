@@ -125,14 +125,20 @@ Public Class ControlTests
         Harness.Run(Sub(h)
                         h.Start()
                         Dim ctrl = h.Forms.frmControl
-                        SetRow(ctrl, 0, "5", "1", "30", "ステップ")
+                        SetRow(ctrl, 0, "5", "1", "2", "ステップ")
+                        SetRow(ctrl, 1, "10", "1", "30", "ステップ")
                         ctrl.chkProgStop.Checked = True
                         StartProgram(h)
                         Harness.WaitFor(Function() h.Unit.Value("OUTP") = "1")
                         Harness.Raise(ctrl, "btnPrgPause_Click", EventArgs.Empty)
                         Harness.WaitFor(Function() h.Forms.frmMain.intAppStat = frmMain.AppStateNum.APP_PROGRAM_PAUSE)
+                        Dim sw = Stopwatch.StartNew()
+                        Harness.WaitFor(Function() sw.ElapsedMilliseconds > 2500)
                         StartProgram(h)
                         Assert.Contains("再開", h.Boxes.Last())
+                        ' 一時停止の間は行の時間に数えない
+                        Assert.Throws(Of TimeoutException)(Sub() Harness.WaitFor(Function() h.Unit.Value("VOLT") = "10", 800))
+                        Harness.WaitFor(Function() h.Unit.Value("VOLT") = "10")
                         Harness.Raise(ctrl, "btnPrgStop_Click", EventArgs.Empty)
                         Harness.WaitFor(Function() h.Forms.frmMain.intAppStat = frmMain.AppStateNum.APP_PROGRAM_STOP AndAlso h.Unit.Value("OUTP") = "0")
                     End Sub)
@@ -148,12 +154,53 @@ Public Class ControlTests
                         Dim ctrl = h.Forms.frmControl
                         SetRow(ctrl, 0, "0", "1", "0.1", "ステップ")
                         SetRow(ctrl, 1, "10", "1", "1", "スイープ")
+                        SetRow(ctrl, 2, "5", "1", "0.5", "スイープ")
                         StartProgram(h)
                         Harness.WaitFor(Function() h.Forms.frmMain.intAppStat = frmMain.AppStateNum.APP_PROGRAM_STOP)
-                        Dim steps = h.Unit.Commands().Where(Function(c) c.StartsWith("VOLT ")).Select(Function(c) Val(c.Substring(5))).Where(Function(v) v > 0 AndAlso v < 10).Distinct().Count()
+                        Dim volts = h.Unit.Commands().Where(Function(c) c.StartsWith("VOLT ")).Select(Function(c) Val(c.Substring(5))).ToList()
+                        Dim top = volts.IndexOf(10)
+                        Dim steps = volts.Take(top).Where(Function(v) v > 0 AndAlso v < 10).Distinct().Count()
                         Assert.InRange(steps, 5, 12)
+                        ' 下りのスイープも段を踏み、目標の 5V より下へは行かない
+                        Assert.Contains(volts.Skip(top), Function(v) 5 < v AndAlso v < 10)
+                        Assert.True(volts.Skip(top).Min() >= 5, "最小 " & volts.Skip(top).Min())
                         Assert.DoesNotContain("OUTP:MODE 2", h.Unit.Commands())
                     End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub AStoppedProgramSendsNoFurtherRow()
+        Harness.Run(Sub(h)
+                        h.Start()
+                        Dim ctrl = h.Forms.frmControl
+                        SetRow(ctrl, 0, "5", "1", "0.01", "ステップ")
+                        SetRow(ctrl, 1, "6", "1", "0.01", "ステップ")
+                        ctrl.txtPrgLoop.Text = "0"
+                        StartProgram(h)
+                        Harness.WaitFor(Function() h.Unit.Commands().Count(Function(c) c = "VOLT 6.00") > 3)
+                        Harness.Raise(ctrl, "btnPrgStop_Click", EventArgs.Empty)
+                        Harness.WaitFor(Function() h.Forms.frmMain.intAppStat = frmMain.AppStateNum.APP_PROGRAM_STOP)
+                        Dim sw = Stopwatch.StartNew()
+                        Harness.WaitFor(Function() sw.ElapsedMilliseconds > 300)
+                        ' 停止を受けた後に次の行は送られない
+                        Dim cmds = h.Unit.Commands().ToList()
+                        Assert.DoesNotContain("OUTP ON", cmds.Skip(cmds.LastIndexOf("SYST:COMM:SER:PACE ACK")))
+                    End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub AHardwareCurrentSweepSendsItsSlewWithCurrentDigits()
+        Harness.Run(Sub(h)
+                        h.Start()
+                        Dim ctrl = h.Forms.frmControl
+                        ctrl.cmbPrgMode.SelectedIndex = 1
+                        SetRow(ctrl, 0, "10", "1", "0.1", "ステップ")
+                        SetRow(ctrl, 1, "10", "1.5", "4", "スイープ")
+                        StartProgram(h)
+                        Harness.WaitFor(Function() h.Unit.Commands().Contains("CURR:SLEW:RIS 0.125"))
+                        Harness.Raise(ctrl, "btnPrgStop_Click", EventArgs.Empty)
+                        Harness.WaitFor(Function() h.Forms.frmMain.intAppStat = frmMain.AppStateNum.APP_PROGRAM_STOP)
+                    End Sub, New PowerSupply.Unit(0, 1, "TORTENO,ZX400M,00000001,1.00"))
     End Sub
 
     <Theory>
