@@ -31,8 +31,9 @@ Partial Public Class frmControl
             tbCurr.BackColor = System.Drawing.SystemColors.Control
         End If
 
-        ' Major version 5 or lower on NT covers Windows 2000, XP and Server 2003.
-        If myOS.Platform = PlatformID.Win32NT AndAlso myOS.Version.Major <= 5 Then
+        ' Meiryo UI ships with NT major version 6 (Vista) and later, not with 2000, XP or Server
+        ' 2003 (major version 5).
+        If myOS.Platform = PlatformID.Win32NT AndAlso 5 < myOS.Version.Major Then
             btnPrgView.Font = New System.Drawing.Font("Meiryo UI", CType(10, Single))
         End If
 
@@ -449,8 +450,9 @@ Partial Public Class frmControl
                 udVolt.Value = CType(pspCtrl.dblVolt, Decimal)
                 tbVolt.Value = CInt(pspCtrl.dblVolt * 10 ^ pspCtrl.intVolt_Digit)
                 udVolt.BackColor = System.Drawing.SystemColors.Window
-            Else
-                ' Any key other than Enter marks the box as edited but not yet committed.
+            ElseIf udVolt.BackColor <> Color.Orange Then
+                ' Any key other than Enter marks the box as edited but not yet committed. The
+                ' Orange soft-limit marking stays, since it is what blocks output-on.
                 udVolt.BackColor = Color.Yellow       'フォーカス
             End If
         Catch ex As Exception

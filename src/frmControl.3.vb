@@ -158,7 +158,8 @@ Partial Public Class frmControl
                 udCurr.Value = CDec(pspCtrl.dblCurr)
                 tbCurr.Value = CInt(pspCtrl.dblCurr * (10 ^ pspCtrl.intCurr_Digit))
                 udCurr.BackColor = SystemColors.Window
-            Else
+            ElseIf udCurr.BackColor <> Color.Orange Then
+                ' As for udVolt, the Orange soft-limit marking stays.
                 udCurr.BackColor = Color.Yellow
             End If
         Catch ex As Exception
@@ -331,6 +332,8 @@ Partial Public Class frmControl
     ''' pspCtrl, and redraws the OVP and OCP text and markers.
     ''' </summary>
     Public Sub ResetCVCC()
+        pspCtrl.dblVolt = frmMain.ResetCv()
+        pspCtrl.dblCurr = frmMain.ResetCc()
         udVolt.Value = CDec(pspCtrl.dblVolt)
         tbVolt.Value = CInt(pspCtrl.dblVolt * (10 ^ pspCtrl.intVolt_Digit))
         udCurr.Value = CDec(pspCtrl.dblCurr)
@@ -341,8 +344,6 @@ Partial Public Class frmControl
         udVolt.Text = frmMain.ResetCv()
         udCurr.Text = frmMain.ResetCc()
 
-        pspCtrl.dblVolt = frmMain.ResetCv()
-        pspCtrl.dblCurr = frmMain.ResetCc()
         udVolt.BackColor = SystemColors.Window
         udCurr.BackColor = SystemColors.Window
 

@@ -716,9 +716,9 @@ Partial Public Class frmControl
         Dim strTmp As String
         Dim i As Integer
 
-        Select Case e.KeyCode
-            Case Keys.C
-                ' Runs on key-up of C, after the grid's own copy has filled the clipboard, and
+        Select Case e.KeyData
+            Case Keys.Control Or Keys.C
+                ' Runs on key-up of Ctrl+C, after the grid's own copy has filled the clipboard, and
                 ' reworks that text the same way as a cut.
                 iData = Clipboard.GetDataObject()
                 strClip = iData.GetData(DataFormats.UnicodeText)

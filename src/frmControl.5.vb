@@ -221,8 +221,9 @@ L0:
         Dim intTimeMSECOND As Integer
         Dim intTimeSECOND As Integer
         Dim intTimeMINUTE As Integer
-        ' Fields are checked in order: loop, OVP/OCP, elapsed time, then stop limits. A conversion
-        ' failure jumps to the empty Catch, which leaves every later field unchanged.
+        ' Fields are checked in order: loop, OVP/OCP, elapsed time, then stop limits. A blank elapsed
+        ' time or stop limit turns that stop off. A conversion failure jumps to the Catch, which
+        ' shows the error, and every later field is left unchanged.
         Try
             ' Input Data Check  
             '   Program Loop
@@ -257,15 +258,15 @@ L0:
                         seCtrl.blnElapsedTime_Ena = False
                         txtElapsedTime.BackColor = System.Drawing.SystemColors.Window
                     End If
-                    ' Blank text turns off the elapsed-time stop and exits the whole check. The
-                    ' voltage and current limit boxes below are then left unprocessed.
+                    ' Blank text turns off the elapsed-time stop and goes on to the voltage and
+                    ' current limit boxes.
                     If ArrayTime(0) <> "" Then
                         intTimeMSECOND = CType(ArrayTime(0), Integer)
                     Else
                         txtElapsedTime.Text = ""
                         seCtrl.blnElapsedTime_Ena = False
                         txtElapsedTime.BackColor = System.Drawing.SystemColors.Window
-                        Exit Sub
+                        GoTo STOP_LIMITS
                     End If
 
 
@@ -294,29 +295,42 @@ L0:
             seCtrl.lngElapsedTime = CLng(tsTime1.TotalMilliseconds)
             Me.txtElapsedTime.BackColor = System.Drawing.SystemColors.Window
 
+STOP_LIMITS:
+            If txtVoltUp.Text = "" Then
+                seCtrl.blnVoltUpper_Ena = False
+            Else
+                seCtrl.dblVoltUpper = CDbl(txtVoltUp.Text)
+                If pspCtrl.dblOvp_MAX < CDbl(txtVoltUp.Text) Then seCtrl.dblVoltUpper = pspCtrl.dblOvp_MAX
+                If CDbl(txtVoltUp.Text) < 0 Then seCtrl.dblVoltUpper = 0
+                seCtrl.blnVoltUpper_Ena = True
+                txtVoltUp.Text = CStr(seCtrl.dblVoltUpper.ToString("F" + pspCtrl.intOvp_Digit.ToString))
+                txtVoltUp.BackColor = System.Drawing.SystemColors.Window
+            End If
 
-            seCtrl.dblVoltUpper = CDbl(txtVoltUp.Text)
-            If pspCtrl.dblOvp_MAX < CDbl(txtVoltUp.Text) Then seCtrl.dblVoltUpper = pspCtrl.dblOvp_MAX
-            If CDbl(txtVoltUp.Text) < 0 Then seCtrl.dblVoltUpper = 0
-            seCtrl.blnVoltUpper_Ena = True
-            txtVoltUp.Text = CStr(seCtrl.dblVoltUpper.ToString("F" + pspCtrl.intOvp_Digit.ToString))
-            txtVoltUp.BackColor = System.Drawing.SystemColors.Window
+            If txtVoltLo.Text = "" Then
+                seCtrl.blnVoltLower_Ena = False
+            Else
+                seCtrl.dblVoltLower = CDbl(txtVoltLo.Text)
+                If pspCtrl.dblOvp_MAX < CDbl(txtVoltLo.Text) Then seCtrl.dblVoltLower = pspCtrl.dblOvp_MAX
+                If CDbl(txtVoltLo.Text) < 0 Then seCtrl.dblVoltLower = 0
+                seCtrl.blnVoltLower_Ena = True
+                txtVoltLo.Text = CStr(seCtrl.dblVoltLower.ToString("F" + pspCtrl.intOvp_Digit.ToString))
+                txtVoltLo.BackColor = System.Drawing.SystemColors.Window
+            End If
 
-            seCtrl.dblVoltLower = CDbl(txtVoltLo.Text)
-            If pspCtrl.dblOvp_MAX < CDbl(txtVoltLo.Text) Then seCtrl.dblVoltLower = pspCtrl.dblOvp_MAX
-            If CDbl(txtVoltLo.Text) < 0 Then seCtrl.dblVoltLower = 0
-            seCtrl.blnVoltLower_Ena = True
-            txtVoltLo.Text = CStr(seCtrl.dblVoltLower.ToString("F" + pspCtrl.intOvp_Digit.ToString))
-            txtVoltLo.BackColor = System.Drawing.SystemColors.Window
-
-            seCtrl.dblCurrUpper = CDbl(txtCurrUp.Text)
-            If pspCtrl.dblOcp_MAX < CDbl(txtCurrUp.Text) Then seCtrl.dblCurrUpper = pspCtrl.dblOcp_MAX
-            If CDbl(txtCurrUp.Text) < 0 Then seCtrl.dblCurrUpper = 0
-            seCtrl.blnCurrUpper_Ena = True
-            txtCurrUp.Text = CStr(seCtrl.dblCurrUpper.ToString("F" + pspCtrl.intOcp_Digit.ToString))
-            txtCurrUp.BackColor = System.Drawing.SystemColors.Window
+            If txtCurrUp.Text = "" Then
+                seCtrl.blnCurrUpper_Ena = False
+            Else
+                seCtrl.dblCurrUpper = CDbl(txtCurrUp.Text)
+                If pspCtrl.dblOcp_MAX < CDbl(txtCurrUp.Text) Then seCtrl.dblCurrUpper = pspCtrl.dblOcp_MAX
+                If CDbl(txtCurrUp.Text) < 0 Then seCtrl.dblCurrUpper = 0
+                seCtrl.blnCurrUpper_Ena = True
+                txtCurrUp.Text = CStr(seCtrl.dblCurrUpper.ToString("F" + pspCtrl.intOcp_Digit.ToString))
+                txtCurrUp.BackColor = System.Drawing.SystemColors.Window
+            End If
         Catch ex As Exception
-
+            MessageBox.Show(ex.Message & " TextBoxDataCheck:Exception", Me.GetType().Assembly.GetName().Name, _
+            MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Sub
 

@@ -1416,6 +1416,7 @@ Partial Public Class frmMain
                 If 0 < strOneLine.ToString.IndexOf("VER1") Then    'Root Line
                 Else
                     OpenEditFile = False
+                    frmControl.blnCheckCell = True
                     ' Exit Function inside Try still runs the Finally, so the reader is closed.
                     Exit Function
                 End If

@@ -47,6 +47,11 @@ Public Class ControlTests
                         Harness.Raise(ctrl, "btnPrgStart_Click", EventArgs.Empty)
                         Assert.Contains("装置の定格を超える値", h.Boxes.Last())
                         Assert.Equal(frmMain.AppStateNum.APP_PROGRAM_STOP, h.Forms.frmMain.intAppStat)
+
+                        ' Ctrl の無い C キーはクリップボードを書き換えない
+                        Clipboard.SetText("abc")
+                        Harness.Raise(ctrl, "DataGridView1_KeyUp", New KeyEventArgs(Keys.C))
+                        Assert.Equal("abc", Clipboard.GetText())
                     End Sub)
     End Sub
 
@@ -70,6 +75,8 @@ Public Class ControlTests
                             Harness.Raise(main, "tsmiNew_Click", EventArgs.Empty)
                             ctrl.cmbPrgMode.SelectedIndex = 0
                             ctrl.txtVoltUp.Text = ""
+                            Harness.Enter(ctrl, "txtCurrUp", "")
+                            Assert.False(ctrl.seCtrl.blnCurrUpper_Ena)
                             Assert.Equal("", ctrl.DataGridView1(0, 1).Value)
                             Assert.Equal("1", ctrl.txtPrgLoop.Text)
 
@@ -81,6 +88,9 @@ Public Class ControlTests
                             Assert.Equal("3", ctrl.txtPrgLoop.Text)
                             Assert.Equal(1, ctrl.cmbPrgMode.SelectedIndex)
                             Assert.Equal("70.0", ctrl.txtVoltUp.Text)
+                            ' 経過時間と電圧下限が空でも、その後の電流上限は読まれる
+                            Assert.True(ctrl.seCtrl.blnCurrUpper_Ena)
+                            Assert.Equal(20.0, ctrl.seCtrl.dblCurrUpper)
                             h.Answer = DialogResult.Yes
                             StartProgram(h)
                             Harness.WaitFor(Function() h.Unit.Value("OUTP") = "1")
@@ -90,6 +100,15 @@ Public Class ControlTests
                             IO.File.WriteAllLines(file, {"5.0", "2.0"})
                             Assert.False(CBool(open.Invoke(main, New Object() {file})))
                             Assert.NotEqual("5.0", ctrl.txtOvp.Text)
+                            ' 開けなかった後も、定格を超える編集は開いた後と同じく定格に抑える
+                            ctrl.DataGridView1.CurrentCell = ctrl.DataGridView1(0, 2)
+                            ctrl.DataGridView1(0, 2).Value = "90"
+                            Assert.Equal("84.00", ctrl.DataGridView1(0, 2).Value)
+
+                            ' 数値でない設定値は知らせる
+                            IO.File.WriteAllLines(file, {"プログラム制御データファイル" & vbTab & "VER1", "abc"})
+                            Assert.True(CBool(open.Invoke(main, New Object() {file})))
+                            Assert.Contains("TextBoxDataCheck", h.Boxes.Last())
                         End Sub)
         Finally
             IO.File.Delete(file)

@@ -59,6 +59,37 @@ Public Class LinkTests
     End Sub
 
     <Fact>
+    Public Sub ASetpointOutsideTheSoftLimitKeepsTheOutputOff()
+        Harness.Run(Sub(h)
+                        h.Preset("ADDR 1;:VOLT 60")
+                        Harness.Settings.chkSoftVoltLim = True
+                        Harness.Settings.SoftVoltMAX = 50
+                        h.Start()
+                        Dim ctrl = h.Forms.frmControl
+                        Harness.Raise(ctrl, "udVolt_KeyDown", New KeyEventArgs(Keys.ShiftKey))
+                        Harness.Raise(ctrl, "btnOutOn_Click", EventArgs.Empty)
+                        Assert.Contains("ソフトウェアリミッター", h.Boxes.Last())
+                        Assert.Equal("0", h.Unit.Value("OUTP"))
+                    End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub WhenASequenceEndsTheControlWindowShowsTheUnitsSetpoints()
+        Harness.Run(Sub(h)
+                        h.Preset("ADDR 1;:SEQ:MODE 1;:SEQ:STAT 1")
+                        Dim main = h.Start()
+                        Dim ctrl = h.Forms.frmControl
+                        Harness.WaitFor(Function() Not Harness.Ctl(Of GroupBox)(ctrl, "groupBox3").Enabled)
+                        main.SetFreeCmd("VOLT 7")
+                        main.SetFreeCmd("CURR 3")
+                        main.SetFreeCmd("SEQ:STAT 0")
+                        Harness.WaitFor(Function() Harness.Ctl(Of GroupBox)(ctrl, "groupBox3").Enabled AndAlso ctrl.pspCtrl.dblVolt = 7)
+                        Assert.Equal(700, Harness.Ctl(Of TrackBar)(ctrl, "tbVolt").Value)
+                        Assert.Equal(300, Harness.Ctl(Of TrackBar)(ctrl, "tbCurr").Value)
+                    End Sub)
+    End Sub
+
+    <Fact>
     Public Sub NoUnitAtTheAddressLeavesItUnconnectedUntilAReconnectFindsOne()
         Harness.Run(Sub(h)
                         Dim main = h.Start(False)
