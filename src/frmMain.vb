@@ -1301,7 +1301,16 @@ Partial Public Class frmMain
                         blnFileHeadOut = False
                     End If
 
+                Catch ex As ThreadAbortException
+                    ' An abort is not a write error. It is raised again at the end of this Catch.
                 Catch ex As Exception
+                    ' A row that cannot be written is reported in the monitor window, and the writer
+                    ' is closed even when its flush fails, so the file is not left open and locked.
+                    Me.BeginInvoke(New MethodInvoker(Sub() frmMonitor.AddLog("計測ファイル保存エラー " & ex.Message, Color.Red)))
+                    Try
+                        If Not swFileOut Is Nothing Then swFileOut.Close()
+                    Catch
+                    End Try
                 End Try
             Loop
         Finally
@@ -1584,8 +1593,8 @@ EXITPOINT:
 
         blnVolt = False
 
-        ' Only identity strings with this prefix are accepted. Any other string takes the branch
-        ' below, which takes the link offline.
+        ' Only identity strings of a model listed below are accepted. Any other string takes the
+        ' Else branch further down, which takes the link offline.
         If psp.strName.Contains("TORTENO,ZX") Then
 
             If psp.strName.Contains("TORTENO,ZX400L") OrElse psp.strName.Contains("TORTENO,ZX-S-400L") Then
@@ -1696,7 +1705,10 @@ EXITPOINT:
                 psp.dblOcp_min = 0.4
                 blnVolt = True
             End If
+        End If
 
+        ' A model that is not listed above has no rating, so it is refused like any other unit.
+        If blnVolt = True Then
 
             ' The full identity string is kept before strName is cut down to its model field.
             strDevice_Info = psp.strName
@@ -1975,10 +1987,10 @@ EXITPOINT:
                                 ' commands, and this thread leaves with the link marked offline.
                                 respDevice.Set()
                                 intAppStat = AppStateNum.APP_OFFLINE
-                                ToolStripStatusLabel1.Text = "(未接続)"
+                                Me.BeginInvoke(New MethodInvoker(Sub() ToolStripStatusLabel1.Text = "(未接続)"))
                                 Dim cad As frmControlcmbAddrDelegate = AddressOf cmbAddr_Access
-                                ' cmbAddr_Access is run through BeginInvoke, so the combo box is
-                                ' touched on the UI thread and not on this worker thread.
+                                ' The status label and cmbAddr_Access are run through BeginInvoke, so
+                                ' they are touched on the UI thread and not on this worker thread.
                                 Me.BeginInvoke(cad)
                                 Exit Sub
                             End If

@@ -266,4 +266,18 @@ Public Class ControlTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub ALogFolderThatIsGoneIsReportedInTheMonitor()
+        Dim dir = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N"))
+        Directory.CreateDirectory(dir)
+        Harness.Run(Sub(h)
+                        Harness.Settings.FileSave = True
+                        Harness.Settings.FilePath = dir
+                        h.Start()
+                        Directory.Delete(dir)
+                        h.OutputOn(5, 1)
+                        Harness.WaitFor(Function() h.Forms.frmMonitor.txtLog.Text.Contains("計測ファイル"))
+                    End Sub)
+    End Sub
+
 End Class

@@ -115,15 +115,17 @@ Public Class LinkTests
                     End Sub, New PowerSupply.Unit(0, 2))
     End Sub
 
-    <Fact>
-    Public Sub AnIdentityThatIsNotAcceptedTakesTheLinkOffline()
+    <Theory>
+    <InlineData("OTHER,PS100,1,1.0")>
+    <InlineData("TORTENO,ZX9999Q,1,1.0")>
+    Public Sub AnIdentityThatIsNotAcceptedTakesTheLinkOffline(ByVal idn As String)
         Harness.Run(Sub(h)
                         Dim main = h.Start(False)
                         Harness.WaitFor(Function() h.Boxes.Count > 0)
                         Assert.Contains("専用です", h.Boxes(0))
                         Harness.WaitFor(Function() main.ToolStripStatusLabel1.Text = "(未接続)")
                         Assert.Equal(frmMain.AppStateNum.APP_OFFLINE, main.intAppStat)
-                    End Sub, New PowerSupply.Unit(0, 1, "OTHER,PS100,1,1.0"))
+                    End Sub, New PowerSupply.Unit(0, 1, idn))
     End Sub
 
 End Class
