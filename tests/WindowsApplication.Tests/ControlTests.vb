@@ -17,6 +17,11 @@ Public Class ControlTests
         Harness.WaitFor(Function() h.Forms.frmMain.intAppStat = frmMain.AppStateNum.APP_PROGRAM_RUN)
     End Sub
 
+    Private Shared Sub StopProgram(ByVal h As Harness)
+        Harness.Raise(h.Forms.frmControl, "btnPrgStop_Click", EventArgs.Empty)
+        Harness.WaitFor(Function() h.Forms.frmMain.intAppStat = frmMain.AppStateNum.APP_PROGRAM_STOP)
+    End Sub
+
     <Fact>
     Public Sub EditingTheGridFormatsAndMarksCellsAndStartRefusesBadPrograms()
         Harness.Run(Sub(h)
@@ -94,8 +99,7 @@ Public Class ControlTests
                             h.Answer = DialogResult.Yes
                             StartProgram(h)
                             Harness.WaitFor(Function() h.Unit.Value("OUTP") = "1")
-                            Harness.Raise(ctrl, "btnPrgStop_Click", EventArgs.Empty)
-                            Harness.WaitFor(Function() h.Forms.frmMain.intAppStat = frmMain.AppStateNum.APP_PROGRAM_STOP)
+                            StopProgram(h)
 
                             IO.File.WriteAllLines(file, {"5.0", "2.0"})
                             Assert.False(CBool(open.Invoke(main, New Object() {file})))
@@ -197,8 +201,7 @@ Public Class ControlTests
                         ctrl.txtPrgLoop.Text = "0"
                         StartProgram(h)
                         Harness.WaitFor(Function() h.Unit.Commands().Count(Function(c) c = "VOLT 6.00") > 3)
-                        Harness.Raise(ctrl, "btnPrgStop_Click", EventArgs.Empty)
-                        Harness.WaitFor(Function() h.Forms.frmMain.intAppStat = frmMain.AppStateNum.APP_PROGRAM_STOP)
+                        StopProgram(h)
                         Dim sw = Stopwatch.StartNew()
                         Harness.WaitFor(Function() sw.ElapsedMilliseconds > 300)
                         ' 停止を受けた後に次の行は送られない
@@ -217,8 +220,7 @@ Public Class ControlTests
                         SetRow(ctrl, 1, "10", "1.5", "4", "スイープ")
                         StartProgram(h)
                         Harness.WaitFor(Function() h.Unit.Commands().Contains("CURR:SLEW:RIS 0.125"))
-                        Harness.Raise(ctrl, "btnPrgStop_Click", EventArgs.Empty)
-                        Harness.WaitFor(Function() h.Forms.frmMain.intAppStat = frmMain.AppStateNum.APP_PROGRAM_STOP)
+                        StopProgram(h)
                     End Sub, New PowerSupply.Unit(0, 1, "TORTENO,ZX400M,00000001,1.00"))
     End Sub
 
