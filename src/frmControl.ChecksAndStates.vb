@@ -165,7 +165,7 @@ Partial Public Class frmControl
         End If
     End Sub
 
-    Private Sub TabControl1_Selecting(sender As Object, e As TabControlCancelEventArgs) Handles tabControl.Selecting
+    Private Sub tabControl_Selecting(sender As Object, e As TabControlCancelEventArgs) Handles tabControl.Selecting
         ' Tab 0 cannot be entered while the loop box is disabled, and tab 1 is blocked in sequence
         ' mode.
         If e.TabPageIndex = 0 AndAlso txtPrgLoop.Enabled = False Then

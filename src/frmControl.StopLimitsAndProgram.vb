@@ -792,7 +792,7 @@ Partial Public Class frmControl
     '------------------------------------------------------------------------------
     '   Event:呼び出し元
     '----------------------------------------------------------------------------
-    Private Sub DataGridView1_CellMouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellMouseEventArgs) Handles DataGridView1.CellMouseUp
+    Private Sub DataGridView1_CellMouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellMouseEventArgs) Handles DataGridView1.CellMouseUp
         '　ProgView表示中の場合、グラフのライン色を番号position選択行にする
         If frmProgView.Visible = True Then
 

@@ -420,7 +420,7 @@ Partial Public Class frmMain
     ''' <param name="sender"></param>
     ''' <param name="e"></param>
     ''' <remarks></remarks>
-    Private Sub Form1_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmMain_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         Me.Text = "LinkAnyArts-SC ZX - (新規作成)"
         ' The UI thread is named here, and the worker threads are named in InitializeSequence.
@@ -710,7 +710,7 @@ Partial Public Class frmMain
     ''' <param name="sender"></param>
     ''' <param name="e"></param>
     ''' <remarks></remarks>
-    Private Sub Form1_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
+    Private Sub frmMain_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
 
         ' Closing is refused while the link is still initialising after a license key was found.
         If intAppStat = AppStateNum.APP_INIT And cpConfig.strLicenseKey <> "" Then
@@ -759,7 +759,7 @@ Partial Public Class frmMain
     ''' <param name="sender"></param>
     ''' <param name="e"></param>
     ''' <remarks></remarks>
-    Private Sub Form1_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles MyBase.FormClosed
+    Private Sub frmMain_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles MyBase.FormClosed
 
         ' Same order as Reconnect: offline first, then close, then wake and join.
         If intAppStat <> AppStateNum.APP_OFFLINE Then
@@ -3289,7 +3289,7 @@ EXITPOINT:
 
     End Sub
 
-    Private Sub ToolStripMenuItem2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsmiManual.Click
+    Private Sub tsmiManual_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsmiManual.Click
         Dim ps As ProcessStartInfo = New ProcessStartInfo()
         Dim p As Process = New Process()
         ' Manual.pdf is looked up in the process's current directory, which need not be the
