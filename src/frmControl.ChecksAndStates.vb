@@ -37,7 +37,7 @@ Partial Public Class frmControl
                 DataGridView1.Item(intCol, intRow).Value = Format(Double.Parse(DataGridView1.Item(intCol, intRow).Value.ToString()), dbl_TIME_FORMAT)
             End If
         Else
-            Dim blnLimeFlag As Boolean
+            Dim blnLimitFlag As Boolean
             Dim dblMax As Double
             Dim dblSoftMax As Double
             Dim dblSoftMin As Double
@@ -46,13 +46,13 @@ Partial Public Class frmControl
                 ' 12.3 is formatted as "12.30".
                 str = 0.ToString("F" + pspCtrl.intVolt_Digit.ToString)
                 dblMax = pspCtrl.dblVolt_MAX
-                blnLimeFlag = frmMain.SWLimit.blnSoftVoltLim
+                blnLimitFlag = frmMain.SWLimit.blnSoftVoltLim
                 dblSoftMax = frmMain.SWLimit.dblSoftVoltMAX
                 dblSoftMin = frmMain.SWLimit.dblSoftVoltmin
             Else
                 str = 0.ToString("F" + pspCtrl.intCurr_Digit.ToString)
                 dblMax = pspCtrl.dblCurr_MAX
-                blnLimeFlag = frmMain.SWLimit.blnSoftCurrLim
+                blnLimitFlag = frmMain.SWLimit.blnSoftCurrLim
                 dblSoftMax = frmMain.SWLimit.dblSoftCurrMAX
                 dblSoftMin = frmMain.SWLimit.dblSoftCurrmin
             End If
@@ -65,7 +65,7 @@ Partial Public Class frmControl
                 Else
                     DataGridView1.Item(intCol, intRow).Style.BackColor = Color.Red
                 End If
-            ElseIf blnLimeFlag = True Then
+            ElseIf blnLimitFlag = True Then
                 If blnCheckCell Then
                     If Double.Parse(DataGridView1.Item(intCol, intRow).Value.ToString) > dblSoftMax Then
                         DataGridView1.Item(intCol, intRow).Value = Format(dblSoftMax, str)
@@ -218,9 +218,9 @@ Partial Public Class frmControl
 L0:
     End Sub
     Public Sub TextBoxDataCheck()
-        Dim intTimeMSECOND As Integer
         Dim intTimeSECOND As Integer
         Dim intTimeMINUTE As Integer
+        Dim intTimeHOUR As Integer
         ' Fields are checked in order: loop, OVP/OCP, elapsed time, then stop limits. A blank elapsed
         ' time or stop limit turns that stop off. A conversion failure jumps to the Catch, which
         ' shows the error, and every later field is left unchanged.
@@ -245,11 +245,11 @@ L0:
             txtOcp.Text = pspCtrl.dblOcp.ToString("F" + pspCtrl.intOcp_Digit.ToString)
             txtOcp.BackColor = System.Drawing.SystemColors.Window
             '   Elaped Time
-            intTimeMSECOND = 0
             intTimeSECOND = 0
             intTimeMINUTE = 0
-            ' Fields are taken from the right. One field fills intTimeMSECOND, two add
-            ' intTimeSECOND, three add intTimeMINUTE, and any field beyond the third is ignored.
+            intTimeHOUR = 0
+            ' Fields are taken from the right. One field fills intTimeSECOND, two add
+            ' intTimeMINUTE, three add intTimeHOUR, and any field beyond the third is ignored.
             Dim ArrayTime() As String = txtElapsedTime.Text.Split(CChar(":"))
             Select Case ArrayTime.Length
                 Case 1
@@ -261,7 +261,7 @@ L0:
                     ' Blank text turns off the elapsed-time stop and goes on to the voltage and
                     ' current limit boxes.
                     If ArrayTime(0) <> "" Then
-                        intTimeMSECOND = CType(ArrayTime(0), Integer)
+                        intTimeSECOND = CType(ArrayTime(0), Integer)
                     Else
                         txtElapsedTime.Text = ""
                         seCtrl.blnElapsedTime_Ena = False
@@ -271,26 +271,26 @@ L0:
 
 
                 Case 2
-                    intTimeMSECOND = CType(ArrayTime(1), Integer)
-                    intTimeSECOND = CType(ArrayTime(0), Integer)
-                Case Else
-                    intTimeMSECOND = CType(ArrayTime(2), Integer)
                     intTimeSECOND = CType(ArrayTime(1), Integer)
                     intTimeMINUTE = CType(ArrayTime(0), Integer)
+                Case Else
+                    intTimeSECOND = CType(ArrayTime(2), Integer)
+                    intTimeMINUTE = CType(ArrayTime(1), Integer)
+                    intTimeHOUR = CType(ArrayTime(0), Integer)
             End Select
             ' Values over 59 carry into the next field. For example, "75" becomes 1 and 15, shown
             ' as "000:01:15".
-            If 59 < intTimeMSECOND Then
-                intTimeSECOND += intTimeMSECOND \ 60
-                intTimeMSECOND = intTimeMSECOND Mod 60
-            End If
             If 59 < intTimeSECOND Then
                 intTimeMINUTE += intTimeSECOND \ 60
                 intTimeSECOND = intTimeSECOND Mod 60
             End If
-            txtElapsedTime.Text = intTimeMINUTE.ToString("000") & ":" & intTimeSECOND.ToString("00") & ":" & intTimeMSECOND.ToString("00")
+            If 59 < intTimeMINUTE Then
+                intTimeHOUR += intTimeMINUTE \ 60
+                intTimeMINUTE = intTimeMINUTE Mod 60
+            End If
+            txtElapsedTime.Text = intTimeHOUR.ToString("000") & ":" & intTimeMINUTE.ToString("00") & ":" & intTimeSECOND.ToString("00")
             seCtrl.blnElapsedTime_Ena = True
-            Dim tsTime1 As TimeSpan = New TimeSpan(intTimeMINUTE, intTimeSECOND, intTimeMSECOND)
+            Dim tsTime1 As TimeSpan = New TimeSpan(intTimeHOUR, intTimeMINUTE, intTimeSECOND)
             seCtrl.tsElapsedTime = tsTime1
             seCtrl.lngElapsedTime = CLng(tsTime1.TotalMilliseconds)
             Me.txtElapsedTime.BackColor = System.Drawing.SystemColors.Window

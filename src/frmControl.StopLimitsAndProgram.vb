@@ -326,7 +326,7 @@ Partial Public Class frmControl
 
     Public Sub Check_Prog()
         Dim index1 As Integer
-        Dim Dblzieg As Double = 0
+        Dim dblTimeTotal As Double = 0
         ' Reset here because Check_Prog_End counts upward from this value.
         intProgEnd = 0
 
@@ -370,8 +370,8 @@ Partial Public Class frmControl
 
             ' Durations are summed, so arrayDGTime holds each row's cumulative end time. For
             ' example, durations 10, 5 and 20 give 10, 15 and 35.
-            Dblzieg = Double.Parse(DataGridView1(2, index1).Value.ToString()) + Dblzieg
-            arrayDGTime(index1) = Dblzieg        'Zieg Grid
+            dblTimeTotal = Double.Parse(DataGridView1(2, index1).Value.ToString()) + dblTimeTotal
+            arrayDGTime(index1) = dblTimeTotal        'Time Grid
             ' Function text maps to mode codes: step 0, sweep 1, OUT OFF 2. Any other text leaves
             ' the previous array value in place.
             Select Case DataGridView1(3, index1).Value.ToString()       'Functions Grid
@@ -409,7 +409,7 @@ Partial Public Class frmControl
         Dim col_index As Integer = 0
 
         Dim Volt_blank As Integer = 0
-        Dim Zieg_blank As Integer = 0
+        Dim Time_blank As Integer = 0
         Dim Function_blank As Integer = 0
 
         ' Walks the grid cell by cell, left to right and row by row, counting visited cells in
@@ -426,7 +426,7 @@ Partial Public Class frmControl
 
                     If DataGridView1(2, row_index).Value Is Nothing OrElse DataGridView1(2, row_index).Value.ToString.Length = 0 Then
                         '時間の空白・・・繰り返し処理
-                        Zieg_blank = 1
+                        Time_blank = 1
                     End If
 
                     If DataGridView1(3, row_index).Value Is Nothing OrElse DataGridView1(3, row_index).Value.ToString.Length = 0 Then
@@ -440,7 +440,7 @@ Partial Public Class frmControl
                     End If
                     If DataGridView1(2, row_index).Value Is Nothing OrElse DataGridView1(2, row_index).Value.ToString.Length = 0 Then
                         '時間の空白・・・繰り返し処理
-                        Zieg_blank = 1
+                        Time_blank = 1
                     End If
                     If DataGridView1(3, row_index).Value Is Nothing OrElse DataGridView1(3, row_index).Value.ToString.Length = 0 Then
                         'ファンクションの空白・・・繰り返し処理
@@ -448,7 +448,7 @@ Partial Public Class frmControl
                     End If
                 End If
 
-                If Volt_blank <> 0 OrElse Zieg_blank <> 0 OrElse Function_blank <> 0 Then
+                If Volt_blank <> 0 OrElse Time_blank <> 0 OrElse Function_blank <> 0 Then
                     Exit While
                 End If
             End If

@@ -377,7 +377,7 @@ Partial Public Class frmMain
     Private intDevAddr As Integer = 1
     Private prPrgData(PRG_ROW_MAX) As ProgramRow
     Private pmPrgManage As ProgramManage
-    Private tmMagange As TimeManager
+    Private tmManage As TimeManager
     Public intAppStat As AppStateNum = AppStateNum.APP_INIT
     Private cpConfig As ConfigParam = Nothing
     Public mfLogData As MeasureFile = Nothing
@@ -632,7 +632,7 @@ Partial Public Class frmMain
         Timer.Enabled = True
         '############################################
 
-        tmMagange.lngMeas = 0
+        tmManage.lngMeas = 0
         mfLogData.blnInitDone = False
 
         pmPrgManage.pcProgramCtrl = ProgramCtrlNum.CTRL_NONE
@@ -1093,7 +1093,7 @@ Partial Public Class frmMain
                 ' 初期処理の最後の応答。コントロール画面に装置の設定値とリミットを渡し、計測を開始する
                 If Long.TryParse(str, lngValue) Then blnSeqMode = (lngValue <> 0)
                 frmControl.frmControlInitialize(pspPS(intDevAddr))
-                tmMagange.lngMeas = TIM_MEAS
+                tmManage.lngMeas = TIM_MEAS
             Case SendStateNum.REQ_MEAS_VOLT
                 If Double.TryParse(str, dblValue) Then pspPS(intDevAddr).dblMeasVolt = dblValue
                 MonitorRenewal()
@@ -1126,7 +1126,7 @@ Partial Public Class frmMain
         End Select
 
         ' DataSendの応答待ちを終了する（応答があったのでタイムアウトではない）
-        tmMagange.lngTmo = 0
+        tmManage.lngTmo = 0
         blnRcvTimeOut = False
         receiveDone.Set()
     End Sub
@@ -1948,10 +1948,10 @@ EXITPOINT:
                         ' about 0.1 s and 1 s.
                         If ssnStat = SendStateNum.WAIT_ACK_ADDR Then
                             blnRcvTimeOut = False
-                            tmMagange.lngTmo = TIM_TMO_ADDR     'ADDR指令のみタイムアウト時間を短く設定、許容値１回時間
+                            tmManage.lngTmo = TIM_TMO_ADDR     'ADDR指令のみタイムアウト時間を短く設定、許容値１回時間
                         Else
                             blnRcvTimeOut = False
-                            tmMagange.lngTmo = SW_MANU_SWEEP
+                            tmManage.lngTmo = SW_MANU_SWEEP
                         End If
                         ' Timer_Tick raises blnRcvTimeOut before it sets receiveDone, so the flag
                         ' is already valid when this wait returns.
@@ -2127,7 +2127,7 @@ EXITPOINT:
 
             Timer.Enabled = True
 
-            tmMagange.lngMeas = 0
+            tmManage.lngMeas = 0
 
             pmPrgManage.pcProgramCtrl = ProgramCtrlNum.CTRL_NONE
             seStopEvent.blnStopEvent_Ena = False
@@ -2511,7 +2511,7 @@ EXITPOINT:
     End Sub
 
     Private Sub ProgramControlSweep(ByVal row As ProgramRow)
-        Dim dblTempVolt As Double
+        Dim dblStep As Double
 
         If pmPrgManage.intMode = MODE_CV Then
             ' The remaining row time is counted in 100 ms steps. At or past the row end, the
@@ -2523,14 +2523,14 @@ EXITPOINT:
                 ' steps. From 0 V to 10 V with 4 s left there are 40 steps, so this step is 0.25
                 ' V. With less than one step left the step is larger than the distance, so rising
                 ' and falling values are both clamped at the target.
-                dblTempVolt = (row.dblVolt - pspPS(intDevAddr).dblVolt) / ((row.dblTime * 1000 - swProgram.ElapsedMilliseconds) / 100)
+                dblStep = (row.dblVolt - pspPS(intDevAddr).dblVolt) / ((row.dblTime * 1000 - swProgram.ElapsedMilliseconds) / 100)
                 If pspPS(intDevAddr).dblVolt <= row.dblVolt Then
-                    pspPS(intDevAddr).dblVolt += dblTempVolt
+                    pspPS(intDevAddr).dblVolt += dblStep
                     If row.dblVolt < pspPS(intDevAddr).dblVolt Then
                         pspPS(intDevAddr).dblVolt = row.dblVolt
                     End If
                 Else
-                    pspPS(intDevAddr).dblVolt += dblTempVolt
+                    pspPS(intDevAddr).dblVolt += dblStep
                     If pspPS(intDevAddr).dblVolt < row.dblVolt Then
                         pspPS(intDevAddr).dblVolt = row.dblVolt
                     End If
@@ -2544,14 +2544,14 @@ EXITPOINT:
             If 0 = (row.dblTime * 1000 - swProgram.ElapsedMilliseconds) / 100 Or (row.dblTime * 1000 - swProgram.ElapsedMilliseconds) / 100 <= 0 Then
                 pspPS(intDevAddr).dblCurr = row.dblCurr
             Else
-                dblTempVolt = (row.dblCurr - pspPS(intDevAddr).dblCurr) / ((row.dblTime * 1000 - swProgram.ElapsedMilliseconds) / 100)
+                dblStep = (row.dblCurr - pspPS(intDevAddr).dblCurr) / ((row.dblTime * 1000 - swProgram.ElapsedMilliseconds) / 100)
                 If pspPS(intDevAddr).dblCurr <= row.dblCurr Then
-                    pspPS(intDevAddr).dblCurr += dblTempVolt
+                    pspPS(intDevAddr).dblCurr += dblStep
                     If row.dblCurr < pspPS(intDevAddr).dblCurr Then
                         pspPS(intDevAddr).dblCurr = row.dblCurr
                     End If
                 Else
-                    pspPS(intDevAddr).dblCurr += dblTempVolt
+                    pspPS(intDevAddr).dblCurr += dblStep
                     If pspPS(intDevAddr).dblCurr < row.dblCurr Then
                         pspPS(intDevAddr).dblCurr = row.dblCurr
                     End If
@@ -2741,9 +2741,9 @@ EXITPOINT:
 
         ' Polling pauses while lngMeas is 0 or the app is in APP_INIT. DataAnalyze starts it when the
         ' last answer of InitialSequence arrives, and this handler reloads it after each query.
-        If 0 < tmMagange.lngMeas And intAppStat <> AppStateNum.APP_INIT Then
-            tmMagange.lngMeas = tmMagange.lngMeas - 1
-            If tmMagange.lngMeas <= 0 Then
+        If 0 < tmManage.lngMeas And intAppStat <> AppStateNum.APP_INIT Then
+            tmManage.lngMeas = tmManage.lngMeas - 1
+            If tmManage.lngMeas <= 0 Then
                 ' One query goes out every TIM_MEAS (5) ticks, in turn: voltage, current, power,
                 ' status, and SEQ:STAT? in sequence mode. At 10 ms per tick a full round takes
                 ' about 200 ms, or 250 ms with the sequence query.
@@ -2768,13 +2768,13 @@ EXITPOINT:
                         EnqueSend("SEQ:STAT?", SendStateNum.REQ_SEQ_STAT)
                         ssnMeas = SendStateNum.REQ_MEAS_VOLT
                 End Select
-                tmMagange.lngMeas = TIM_MEAS
+                tmManage.lngMeas = TIM_MEAS
             End If
         End If
 
-        If 0 < tmMagange.lngTmo Then
-            tmMagange.lngTmo = tmMagange.lngTmo - 1
-            If tmMagange.lngTmo <= 0 Then
+        If 0 < tmManage.lngTmo Then
+            tmManage.lngTmo = tmManage.lngTmo - 1
+            If tmManage.lngTmo <= 0 Then
                 ' blnRcvTimeOut must be True before receiveDone is set, because DataSend reads the
                 ' flag as soon as its wait returns.
                 blnRcvTimeOut = True
@@ -2914,11 +2914,11 @@ EXITPOINT:
         End If
 
         ' The debug window refreshes every 51 ticks, about 0.5 s.
-        If 50 < tmMagange.lngDebug Then
-            tmMagange.lngDebug = 0
+        If 50 < tmManage.lngDebug Then
+            tmManage.lngDebug = 0
             Call frmDebug.RenewalTextBox()
         Else
-            tmMagange.lngDebug += 1
+            tmManage.lngDebug += 1
         End If
 
         ' sbMainTimer keeps this tick's duration in ms, and TP06 returns it.
