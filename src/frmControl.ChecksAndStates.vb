@@ -97,7 +97,7 @@ Partial Public Class frmControl
         ' Scans at most 100 rows and stops at the first incomplete one. If all 100 rows are
         ' complete, the loop leaves i at 100, so the value returned is always the count of leading
         ' complete rows.
-        For i = 0 To 99
+        For i = 0 To frmMain.PRG_ROW_MAX
             If pmCtrl.intMode = frmMain.ProgramModeNum.MODE_CV Then
                 If (DataGridView1.Item(0, i).Value Is Nothing OrElse DataGridView1.Item(0, i).Value.ToString.Length = 0) Or
                    ((DataGridView1.Item(2, i).Value Is Nothing OrElse DataGridView1.Item(2, i).Value.ToString.Length = 0) Or
@@ -229,7 +229,7 @@ L0:
             '   Program Loop
             pmCtrl.lngLoopEnd = CLng(txtPrgLoop.Text)
             ' The loop count is clamped to the range 0 to 9999 and redisplayed without decimals.
-            If 9999 < CLng(txtPrgLoop.Text) Then pmCtrl.lngLoopEnd = 9999
+            If frmMain.PRG_LOOP_MAX < CLng(txtPrgLoop.Text) Then pmCtrl.lngLoopEnd = frmMain.PRG_LOOP_MAX
             If CLng(txtPrgLoop.Text) < 0 Then pmCtrl.lngLoopEnd = 0
             txtPrgLoop.Text = pmCtrl.lngLoopEnd.ToString("0")
             txtPrgLoop.BackColor = System.Drawing.SystemColors.Window

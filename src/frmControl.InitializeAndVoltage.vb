@@ -70,10 +70,10 @@ Partial Public Class frmControl
         Call SetDataGridViewStyle()
         number = New System.Text.RegularExpressions.Regex("^([0-9]+\.?[0-9]*|\.[0-9]+)$")
         ReDim prCtrl(frmMain.PRG_ROW_MAX)
-        ReDim arrayDGVolt(99)
-        ReDim arrayDGAmp(99)
-        ReDim arrayDGTime(99)
-        ReDim arrayDGMode(99)
+        ReDim arrayDGVolt(frmMain.PRG_ROW_MAX)
+        ReDim arrayDGAmp(frmMain.PRG_ROW_MAX)
+        ReDim arrayDGTime(frmMain.PRG_ROW_MAX)
+        ReDim arrayDGMode(frmMain.PRG_ROW_MAX)
         '制御時間 最小0.01秒～最大PRG_TIME_MAX秒
         dbl_TIME_MIN = 0.01
         dbl_TIME_MAX = frmMain.PRG_TIME_MAX
@@ -317,7 +317,7 @@ Partial Public Class frmControl
         Dim i As Integer
         ' Rows 0 to 99 and columns 0 to 3 are cleared, so the grid must have at least 100 rows and
         ' 4 columns, or Item throws.
-        For i = 0 To 99
+        For i = 0 To frmMain.PRG_ROW_MAX
             DataGridView1.Item(0, i).Value = ""
             DataGridView1.Item(1, i).Value = ""
             DataGridView1.Item(2, i).Value = ""
@@ -370,7 +370,7 @@ Partial Public Class frmControl
                 ' blnGlobalOutp takes the checkbox state when the output is switched, not when the
                 ' box is ticked.
                 blnGlobalOutp = CheckBox1.Checked
-                frmMain.SetOutput(1)
+                frmMain.SetOutput(frmMain.OUT_ON)
             End If
         End If
     End Sub
@@ -379,7 +379,7 @@ Partial Public Class frmControl
         frmMain.blnControl_Ena = True
         frmMain.mfLogData.blnMeasFileEna = False
         blnGlobalOutp = CheckBox1.Checked
-        frmMain.SetOutput(0)
+        frmMain.SetOutput(frmMain.OUT_OFF)
     End Sub
 #End Region
 

@@ -164,7 +164,7 @@ Partial Public Class frmControl
                 ' The value is clamped to 0 to 9999. If parsing fails, lngLoopEnd keeps its old
                 ' value and the field stays yellow.
                 pmCtrl.lngLoopEnd = CLng(txtPrgLoop.Text)
-                If 9999 < CLng(txtPrgLoop.Text) Then pmCtrl.lngLoopEnd = 9999
+                If frmMain.PRG_LOOP_MAX < CLng(txtPrgLoop.Text) Then pmCtrl.lngLoopEnd = frmMain.PRG_LOOP_MAX
                 If CLng(txtPrgLoop.Text) < 0 Then pmCtrl.lngLoopEnd = 0
                 txtPrgLoop.Text = pmCtrl.lngLoopEnd.ToString("0")
                 txtPrgLoop.BackColor = SystemColors.Window
@@ -198,7 +198,7 @@ Partial Public Class frmControl
         ' orange a value above the software limiter. The first marked cell found cancels the
         ' start.
         For index1 = 0 To 3
-            For index2 = 0 To 99
+            For index2 = 0 To frmMain.PRG_ROW_MAX
                 If DataGridView1(index1, index2).Style.BackColor = Color.Red Then
                     MessageBox.Show("装置の定格を超える値が設定されています。" _
                                   & vbNewLine _
@@ -284,7 +284,7 @@ Partial Public Class frmControl
             ' from CheckBox1, not from its earlier value.
             Dim blnTmpCheck As Boolean = CheckBox1.Checked
             blnGlobalOutp = False
-            frmMain.SetOutput(0)
+            frmMain.SetOutput(frmMain.OUT_OFF)
             blnGlobalOutp = blnTmpCheck
         End If
 
@@ -304,7 +304,7 @@ Partial Public Class frmControl
         If chkProgStop.Checked = True Then
             Dim blnTmpCheck As Boolean = CheckBox1.Checked
             blnGlobalOutp = False
-            frmMain.SetOutput(0)
+            frmMain.SetOutput(frmMain.OUT_OFF)
             blnGlobalOutp = blnTmpCheck
         End If
     End Sub
@@ -333,10 +333,10 @@ Partial Public Class frmControl
         'Grid　チャート表示作成
         If cmbPrgMode.SelectedIndex = 0 Then
             '定電圧設定の場合
-            ProgMode = 0    'グラフ作成、プログラム判定に使用
+            ProgMode = frmMain.MODE_CV    'グラフ作成、プログラム判定に使用
         Else
             '定電流設定の場合
-            ProgMode = 1    'グラフ作成、プログラム判定に使用
+            ProgMode = frmMain.MODE_CC    'グラフ作成、プログラム判定に使用
         End If
 
         'データグリッド設定（End 有効ヶ所探し）
@@ -356,13 +356,13 @@ Partial Public Class frmControl
         For index1 = 0 To intProgEnd
             ' In constant-current mode a blank voltage cell takes the supply's maximum voltage.
             ' Below, in constant-voltage mode, a blank current cell takes the maximum current.
-            If ProgMode = 1 And (DataGridView1(0, index1).Value Is Nothing OrElse DataGridView1(0, index1).Value.ToString.Length = 0) Then
+            If ProgMode = frmMain.MODE_CC And (DataGridView1(0, index1).Value Is Nothing OrElse DataGridView1(0, index1).Value.ToString.Length = 0) Then
                 arrayDGVolt(index1) = pspCtrl.dblVolt_MAX
             Else
                 arrayDGVolt(index1) = Double.Parse(DataGridView1(0, index1).Value.ToString())  'Volt Grid
             End If
 
-            If ProgMode = 0 And (DataGridView1(1, index1).Value Is Nothing OrElse DataGridView1(1, index1).Value.ToString.Length = 0) Then
+            If ProgMode = frmMain.MODE_CV And (DataGridView1(1, index1).Value Is Nothing OrElse DataGridView1(1, index1).Value.ToString.Length = 0) Then
                 arrayDGAmp(index1) = pspCtrl.dblCurr_MAX
             Else
                 arrayDGAmp(index1) = Double.Parse(DataGridView1(1, index1).Value.ToString())   'Ampare Grid
@@ -418,7 +418,7 @@ Partial Public Class frmControl
         ' mode 1.
         While (True)
             If DataGridView1(col_index, row_index).Value Is Nothing OrElse DataGridView1(col_index, row_index).Value.ToString().Length = 0 Then
-                If ProgMode = 0 Then
+                If ProgMode = frmMain.MODE_CV Then
                     If DataGridView1(0, row_index).Value Is Nothing OrElse DataGridView1(0, row_index).Value.ToString.Length = 0 Then
                         '定電圧プログラムの空白・・・未入力
                         Volt_blank = 1
@@ -433,7 +433,7 @@ Partial Public Class frmControl
                         'ファンクションの空白・・・繰り返し処理
                         Function_blank = 1
                     End If
-                ElseIf ProgMode = 1 Then
+                ElseIf ProgMode = frmMain.MODE_CC Then
                     If DataGridView1(1, row_index).Value Is Nothing OrElse DataGridView1(1, row_index).Value.ToString.Length = 0 Then
                         '定電流プログラムの空白・・・未入力
                         Volt_blank = 1
@@ -802,7 +802,7 @@ Partial Public Class frmControl
             ' プログラムビューの書き込んでいるデータをクリアー
             frmProgView.Clear_Plot()
             ' Each selected row is passed to the view through SelectRow in turn.
-            For index = 0 To 99 Step 1
+            For index = 0 To frmMain.PRG_ROW_MAX Step 1
                 If DataGridView1.Rows(index).Selected = True Then
                     SelectRow = index
                     frmProgView.BackColor_Chenge()

@@ -47,9 +47,6 @@ Partial Public Class frmMain
     ''' Used as 1000 * 1000 * 10 DateTime ticks, one second between CSV rows.
     ''' </summary>
     Public Const TIM_MEAS_FILE As Long = 1000   '計測ファイル記録 1000/秒
-    ''' <summary>
-    ''' Also used as the normal reply timeout: 100 Timer ticks, about 1 s.
-    ''' </summary>
     Public Const SW_MANU_SWEEP As Long = 100   '手動スイープ 間隔
 
     Public Const OUT_OFF As Integer = 0 '出力OFF
@@ -1008,7 +1005,7 @@ Partial Public Class frmMain
         ' Receiving starts only after a successful connect. A failed connect leaves the socket
         ' idle.
         If sockClient.Connected Then
-            sockClient.BeginReceive(soClientRcv.bytBuff, 0, 1024, SocketFlags.None, New AsyncCallback(AddressOf ReceiveCallback), sockClient)
+            sockClient.BeginReceive(soClientRcv.bytBuff, 0, StateObject.buffsize, SocketFlags.None, New AsyncCallback(AddressOf ReceiveCallback), sockClient)
         End If
     End Sub
 
@@ -1030,7 +1027,7 @@ Partial Public Class frmMain
                 soClientRcv.sb.Length = 0
                 ' The next receive is posted before the data is handed on, so reading continues
                 ' while the UI thread parses.
-                Me.sockClient.BeginReceive(soClientRcv.bytBuff, 0, 1024, SocketFlags.None, New AsyncCallback(AddressOf ReceiveCallback), Me.sockClient)
+                Me.sockClient.BeginReceive(soClientRcv.bytBuff, 0, StateObject.buffsize, SocketFlags.None, New AsyncCallback(AddressOf ReceiveCallback), Me.sockClient)
 
                 If strData <> vbNullChar Then
                     Me.BeginInvoke(daad, New Object() {strData})
@@ -1944,14 +1941,14 @@ EXITPOINT:
                             End If
                         End If
                         ' The timeout is counted in Timer ticks: 10 for ADDR and 100
-                        ' (SW_MANU_SWEEP) for other commands. At the 10 ms Timer interval that is
+                        ' (TIM_TMO) for other commands. At the 10 ms Timer interval that is
                         ' about 0.1 s and 1 s.
                         If ssnStat = SendStateNum.WAIT_ACK_ADDR Then
                             blnRcvTimeOut = False
                             tmManage.lngTmo = TIM_TMO_ADDR     'ADDR指令のみタイムアウト時間を短く設定、許容値１回時間
                         Else
                             blnRcvTimeOut = False
-                            tmManage.lngTmo = SW_MANU_SWEEP
+                            tmManage.lngTmo = TIM_TMO
                         End If
                         ' Timer_Tick raises blnRcvTimeOut before it sets receiveDone, so the flag
                         ' is already valid when this wait returns.
@@ -2612,9 +2609,9 @@ EXITPOINT:
             mfLogData.dtStartDate = DateTime.Now
             ' dblTime is in seconds, and multiplying by 10,000,000 gives DateTime ticks. For
             ' example, 2.5 s becomes 25,000,000 ticks.
-            lngpreDateTime = mfLogData.dtStartDate.Ticks + CLng(prPrgData(pmPrgManage.intIndex).dblTime * 10000000)
+            lngpreDateTime = mfLogData.dtStartDate.Ticks + CLng(prPrgData(pmPrgManage.intIndex).dblTime * TimeSpan.TicksPerSecond)
         Else
-            lngpreDateTime = DateTime.Now.Ticks + CLng(prPrgData(pmPrgManage.intIndex).dblTime * 10000000)
+            lngpreDateTime = DateTime.Now.Ticks + CLng(prPrgData(pmPrgManage.intIndex).dblTime * TimeSpan.TicksPerSecond)
         End If
 
         pmPrgManage.lngLoop = 1
@@ -2669,7 +2666,7 @@ EXITPOINT:
             End If
             ' The end time is advanced from the previous end time, not from Now, so rows do not
             ' drift. A 5 s row adds 5 * 10,000,000 = 50,000,000 ticks.
-            lngpreDateTime += CLng(prPrgData(pmPrgManage.intIndex).dblTime * 10000000)
+            lngpreDateTime += CLng(prPrgData(pmPrgManage.intIndex).dblTime * TimeSpan.TicksPerSecond)
             ' swProgram restarts for every row, and ProgramControlSweep measures elapsed time from
             ' the row start.
             swProgram.Reset()

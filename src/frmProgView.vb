@@ -27,14 +27,14 @@ Public Class frmProgView
         Dim dblValue As Double
 
         lblNothing.Visible = False
-        If frmControl.ProgMode = 0 Then
+        If frmControl.ProgMode = frmMain.MODE_CV Then
             ChartProgView.ChartAreas(0).AxisY.Title = "電圧[V]"
         Else
             ChartProgView.ChartAreas(0).AxisY.Title = "電流[A]"
         End If
 
         For index = 0 To frmControl.intProgEnd
-            If frmControl.ProgMode = 0 Then
+            If frmControl.ProgMode = frmMain.MODE_CV Then
                 dblValue = frmControl.arrayDGVolt(index)
             Else
                 dblValue = frmControl.arrayDGAmp(index)
