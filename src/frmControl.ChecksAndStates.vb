@@ -303,7 +303,7 @@ STOP_LIMITS:
                 If pspCtrl.dblOvp_MAX < CDbl(txtVoltUp.Text) Then seCtrl.dblVoltUpper = pspCtrl.dblOvp_MAX
                 If CDbl(txtVoltUp.Text) < 0 Then seCtrl.dblVoltUpper = 0
                 seCtrl.blnVoltUpper_Ena = True
-                txtVoltUp.Text = CStr(seCtrl.dblVoltUpper.ToString("F" + pspCtrl.intOvp_Digit.ToString))
+                txtVoltUp.Text = seCtrl.dblVoltUpper.ToString("F" + pspCtrl.intOvp_Digit.ToString)
                 txtVoltUp.BackColor = System.Drawing.SystemColors.Window
             End If
 
@@ -314,7 +314,7 @@ STOP_LIMITS:
                 If pspCtrl.dblOvp_MAX < CDbl(txtVoltLo.Text) Then seCtrl.dblVoltLower = pspCtrl.dblOvp_MAX
                 If CDbl(txtVoltLo.Text) < 0 Then seCtrl.dblVoltLower = 0
                 seCtrl.blnVoltLower_Ena = True
-                txtVoltLo.Text = CStr(seCtrl.dblVoltLower.ToString("F" + pspCtrl.intOvp_Digit.ToString))
+                txtVoltLo.Text = seCtrl.dblVoltLower.ToString("F" + pspCtrl.intOvp_Digit.ToString)
                 txtVoltLo.BackColor = System.Drawing.SystemColors.Window
             End If
 
@@ -325,7 +325,7 @@ STOP_LIMITS:
                 If pspCtrl.dblOcp_MAX < CDbl(txtCurrUp.Text) Then seCtrl.dblCurrUpper = pspCtrl.dblOcp_MAX
                 If CDbl(txtCurrUp.Text) < 0 Then seCtrl.dblCurrUpper = 0
                 seCtrl.blnCurrUpper_Ena = True
-                txtCurrUp.Text = CStr(seCtrl.dblCurrUpper.ToString("F" + pspCtrl.intOcp_Digit.ToString))
+                txtCurrUp.Text = seCtrl.dblCurrUpper.ToString("F" + pspCtrl.intOcp_Digit.ToString)
                 txtCurrUp.BackColor = System.Drawing.SystemColors.Window
             End If
         Catch ex As Exception

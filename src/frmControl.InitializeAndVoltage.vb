@@ -34,7 +34,7 @@ Partial Public Class frmControl
         ' Meiryo UI ships with NT major version 6 (Vista) and later, not with 2000, XP or Server
         ' 2003 (major version 5).
         If myOS.Platform = PlatformID.Win32NT AndAlso 5 < myOS.Version.Major Then
-            btnPrgView.Font = New System.Drawing.Font("Meiryo UI", CType(10, Single))
+            btnPrgView.Font = New System.Drawing.Font("Meiryo UI", 10)
         End If
 
         '電圧・電流ラベル
@@ -128,9 +128,6 @@ Partial Public Class frmControl
 
     Public Sub frmControlInitialize(ByVal psp As frmMain.PowerSupplyProperty)
 
-        'Delta R
-        Dim DeltaR As Double = 0
-
         pspCtrl = psp
 
         udVolt.Value = 0
@@ -162,7 +159,7 @@ Partial Public Class frmControl
             lblDeltaRDis.Visible = False
         Else
             ' When Delta R is not supported, the box shows 0 and stays disabled.
-            udDeltaR.Value = CType(DeltaR, Decimal)
+            udDeltaR.Value = 0
             udDeltaR.Enabled = False
             btnSetDeltaR.Enabled = False
             lblDeltaRDis.Visible = True
@@ -196,7 +193,7 @@ Partial Public Class frmControl
 
             ' The saved step is used only if it is coarser than the device resolution. Otherwise
             ' the finest step is kept, so the step never falls below one display unit.
-            If CDbl(My.Settings.VoltStep) <= CDbl(CType(CType(txtVoltSmall.Text, Double), Decimal)) Then
+            If CDbl(My.Settings.VoltStep) <= CDbl(txtVoltSmall.Text) Then
                 txtVoltSmall.Text = CType(10 ^ (-1 * pspCtrl.intVolt_Digit), Decimal).ToString
             Else
                 txtVoltSmall.Text = CType(My.Settings.VoltStep.ToString, Double).ToString("F" & pspCtrl.intVolt_Digit.ToString)
@@ -204,7 +201,7 @@ Partial Public Class frmControl
                 frmMain.dblVoltStep = udVolt.Increment
             End If
 
-            If CDbl(My.Settings.CurrStep) <= CDbl(CType(CType(txtCurrSmall.Text, Double), Decimal)) Then
+            If CDbl(My.Settings.CurrStep) <= CDbl(txtCurrSmall.Text) Then
                 txtCurrSmall.Text = CType(10 ^ (-1 * pspCtrl.intCurr_Digit), Decimal).ToString
             Else
                 txtCurrSmall.Text = CType(My.Settings.CurrStep.ToString, Double).ToString("F" & pspCtrl.intCurr_Digit.ToString)

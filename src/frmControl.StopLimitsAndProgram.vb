@@ -571,7 +571,6 @@ Partial Public Class frmControl
         Dim strValues As String
         Dim intDimRows As Integer
         Dim intDimColumns As Integer
-        Dim strTmp As String
         Dim j As Integer
         Dim cell As DataGridViewCell
         Dim iData As IDataObject
@@ -623,8 +622,7 @@ Partial Public Class frmControl
                     For j = 0 To UBound(strClipRow) Step 1
                         strClipRow(j) = Mid(strClipRow(j), 2)
                     Next
-                    strTmp = String.Join(vbCrLf, strClipRow)
-                    strClip = strTmp
+                    strClip = String.Join(vbCrLf, strClipRow)
                 End If
                 ' A trailing CRLF is appended because the paste loop skips the text after the last
                 ' CRLF. Without it the final copied row would not paste.
@@ -713,7 +711,6 @@ Partial Public Class frmControl
         Dim strClipCol() As String     '貼り付けるデータをタブ位置毎に格納
         Dim intDimColumns As Integer        '貼り付けるデータのタブ数
         Dim intDimRows As Integer
-        Dim strTmp As String
         Dim i As Integer
 
         Select Case e.KeyData
@@ -734,8 +731,7 @@ Partial Public Class frmControl
                     For i = 0 To UBound(strClipRow) Step 1
                         strClipRow(i) = Mid(strClipRow(i), 2)
                     Next
-                    strTmp = String.Join(vbCrLf, strClipRow)
-                    strClip = strTmp
+                    strClip = String.Join(vbCrLf, strClipRow)
                 End If
 
                 If strClip <> vbNullString Then

@@ -1176,7 +1176,6 @@ Partial Public Class frmMain
 
         strCsvHead = "時刻,経過時間,アドレス,計測電圧,計測電流,計測電力,CVCC,状態,"
         strFileName = New StringBuilder(1024)
-        strTempPath = New StringBuilder(1024)
         strCsvData = New StringBuilder(1024)
         strEvent = New StringBuilder(32)
         ' strTempPath and strfilepath refer to the same StringBuilder, so clearing and refilling
@@ -1396,7 +1395,6 @@ Partial Public Class frmMain
     Private Function OpenEditFile(ByVal filename As String) As Boolean
 
         Dim intRow As Integer
-        Dim intCell As Integer
         Dim intFind As Integer
         Dim intLastFind As Integer
         Dim strCsvField As String = vbTab
@@ -1582,7 +1580,6 @@ EXITPOINT:
         Dim dblDeltaDigit As Double = 0
         Dim dblDevVoltMax As Double = 0
         Dim dblDevCurrMax As Double = 0
-        Dim strTypeName As String = ""
 
         Dim intFirstIndex As Integer = 0
         Dim intsecondIndex As Integer = 0
@@ -1881,8 +1878,6 @@ EXITPOINT:
     Private Sub DataSend()
 
         Dim sndreq As SendReq = New SendReq
-        Dim bln As Boolean
-        Dim strCmdBuff As String = ""
 
         Dim strCmd As String
         Dim strPreCmd As String = ""
@@ -1895,7 +1890,7 @@ EXITPOINT:
                 ' With an empty queue the loop sleeps 10 ms, so a new command can wait up to about
                 ' 10 ms before it is sent.
                 If 0 < qSend.Count Then
-                    bln = qSend.TryDequeue(sndreq)
+                    qSend.TryDequeue(sndreq)
 
                     ' Every queued command gets vbNewLine (CR LF) appended before it is sent.
                     strCmd = sndreq.Cmd & vbNewLine
@@ -3017,13 +3012,6 @@ EXITPOINT:
 
     '接続装置のFUNCTION設定
     Private Sub tsmiFunction_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsmiFunction.Click
-
-        Dim dblDeltaDigit As Double = 0
-        Dim dblDevMax As Double = 0
-        Dim strTypeName As String = ""
-
-        Dim intFirstIndex As Integer = 0
-        Dim intsecondIndex As Integer = 0
 
         If pspPS(intDevAddr).blnDeltaR_Ena Then blnFOption_Ena = True Else blnFOption_Ena = False
         intFunction_Addr = intDevAddr
