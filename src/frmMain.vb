@@ -2335,10 +2335,10 @@ EXITPOINT:
         ' Requests made in other states are ignored.
         Select Case intAppStat
             Case AppStateNum.APP_INIT
-            Case AppStateNum.APP_PROGRAM_STOP   '## S00
+            Case AppStateNum.APP_PROGRAM_STOP
                 pmPrgManage.pcProgramCtrl = ProgramCtrlNum.CTRL_START
             Case AppStateNum.APP_PROGRAM_RUN
-            Case AppStateNum.APP_PROGRAM_PAUSE  '## S00
+            Case AppStateNum.APP_PROGRAM_PAUSE
                 pmPrgManage.pcProgramCtrl = ProgramCtrlNum.CTRL_START
             Case AppStateNum.APP_ALARM
         End Select
@@ -2350,7 +2350,7 @@ EXITPOINT:
         Select Case intAppStat
             Case AppStateNum.APP_INIT
             Case AppStateNum.APP_PROGRAM_STOP
-            Case AppStateNum.APP_PROGRAM_RUN    '## S00
+            Case AppStateNum.APP_PROGRAM_RUN
                 pmPrgManage.pcProgramCtrl = ProgramCtrlNum.CTRL_STOP
             Case AppStateNum.APP_PROGRAM_PAUSE
                 pmPrgManage.pcProgramCtrl = ProgramCtrlNum.CTRL_STOP
@@ -2364,7 +2364,7 @@ EXITPOINT:
         Select Case intAppStat
             Case AppStateNum.APP_INIT
             Case AppStateNum.APP_PROGRAM_STOP
-            Case AppStateNum.APP_PROGRAM_RUN    '## S00
+            Case AppStateNum.APP_PROGRAM_RUN
                 pmPrgManage.pcProgramCtrl = ProgramCtrlNum.CTRL_PAUSE
             Case AppStateNum.APP_PROGRAM_PAUSE
             Case AppStateNum.APP_ALARM
