@@ -932,7 +932,7 @@ Partial Public Class frmMain
         SerialPort.DataBits = 8
         SerialPort.StopBits = IO.Ports.StopBits.One
         SerialPort.Handshake = IO.Ports.Handshake.None
-        SerialPort.RtsEnable = Enabled
+        SerialPort.RtsEnable = True
         SerialPort.ReadBufferSize = 1024
 
         Try
